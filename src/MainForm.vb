@@ -1,0 +1,192 @@
+Imports CSearcher
+Imports System.Runtime.InteropServices
+Imports BrightIdeasSoftware
+Imports System.Windows.Forms.DataVisualization.Charting
+Imports System.IO
+Imports System.IO.Compression
+
+Partial Public NotInheritable Class MainForm
+    Inherits Form
+
+    ''' <summary>
+    ''' These are Shared, so every MainForm instance sees the same result list and filter text.
+    ''' </summary>
+    Private Shared _results As New List(Of ResultInfo)
+    Private Shared _nameFilter As String
+    Private Shared _extensionFilter As String
+    Private Shared _folderFilter As String
+
+    Private _iconProvider As ImageListBinder
+    Private _nameColumn As OLVColumn
+
+    Private _duplicateNameCheck As CheckBox
+    Private _duplicateHashCheck As CheckBox
+    Private _excludeFolders As CheckBox
+    Private _excludeFiles As CheckBox
+
+    Private _nameSizeCounts As Hashtable
+    Private _md5Counts As Hashtable
+
+    Public Configuration As CSearcher.XMLConfiguration
+
+    ''' <summary>
+    ''' Row filter for the list view. Filter strings are matched against upper-cased text, so they
+    ''' must already be upper case. No filter may be Nothing, and neither may Name, Folder or Ext.
+    ''' An empty filter matches all rows.
+    ''' </summary>
+    Private Function MatchesFilter(rowObject As Object) As Boolean
+        Dim result As ResultInfo = CType(rowObject, ResultInfo)
+        If result Is Nothing Then
+            Return False
+        End If
+        If (result.isfile AndAlso _excludeFiles.Checked) OrElse (Not result.isfile AndAlso _excludeFolders.Checked) Then
+            Return False
+        End If
+        If Not result.Name.ToUpper().Contains(_nameFilter) OrElse Not result.Folder.ToUpper().Contains(_folderFilter) OrElse Not result.Ext.ToUpper().Contains(_extensionFilter) Then
+            Return False
+        End If
+        If _duplicateNameCheck.Checked Then
+            ' Folders never pass a duplicate filter.
+            If Not result.isfile Then
+                Return False
+            End If
+            ' The key joins name and size, e.g. "a.txt" of 120 bytes gives "a.txt120". A missing
+            ' key unboxes as 0, so uncounted rows are hidden as non-duplicates.
+            Dim key As String = result.Name + result.Size.ToString()
+            If DirectCast(_nameSizeCounts(key), Integer) <= 1 Then
+                Return False
+            End If
+        End If
+        If _duplicateHashCheck.Checked Then
+            If Not result.isfile Then
+                Return False
+            End If
+            ' A hash counted once, or not counted at all, hides the row.
+            If DirectCast(_md5Counts(result.MD5), Integer) <= 1 Then
+                Return False
+            End If
+        End If
+        Return True
+    End Function
+
+    Private Sub OnToolTipShowing(sender As Object, e As ToolTipShowingEventArgs)
+        If e.Column Is _nameColumn Then
+            Dim result As ResultInfo = CType(e.Model, ResultInfo)
+            If Not Configuration.NoResultsNameTooltip Then
+                e.Text = result.Path
+                Return
+            End If
+            e.Text = ""
+        End If
+    End Sub
+
+    Private Function GetIcon(rowObject As Object) As Object
+        Try
+            ' Any failure, including a row of another type, falls back to image index 0.
+            Return _iconProvider.GetImageIndex(CType(rowObject, ResultInfo), Configuration.NoResultsIcons)
+        Catch
+            Return 0
+        End Try
+    End Function
+
+    Private Shared Function GetModifiedLocal(rowObject As Object) As Object
+        Dim result As ResultInfo
+        Dim value As Object
+        Try
+            result = CType(rowObject, ResultInfo)
+            ' Shifts the stored time by the hour part of the local offset at that date, e.g.
+            ' +05:30 adds 5 hours. A failed cast gives an empty cell.
+            value = result.DateModified.AddHours(CDbl(TimeZoneInfo.Local.GetUtcOffset(result.DateModified).Hours))
+        Catch
+            Return ""
+        End Try
+        Return value
+    End Function
+
+    Private Shared Function GetAccessedLocal(rowObject As Object) As Object
+        Dim result As ResultInfo
+        Dim value As Object
+        Try
+            result = CType(rowObject, ResultInfo)
+            value = result.DateAccessed.AddHours(CDbl(TimeZoneInfo.Local.GetUtcOffset(result.DateAccessed).Hours))
+        Catch
+            Return ""
+        End Try
+        Return value
+    End Function
+
+    Private Shared Function GetCreatedLocal(rowObject As Object) As Object
+        Dim result As ResultInfo
+        Dim value As Object
+        Try
+            result = CType(rowObject, ResultInfo)
+            value = result.DateCreated.AddHours(CDbl(TimeZoneInfo.Local.GetUtcOffset(result.DateCreated).Hours))
+        Catch
+            Return ""
+        End Try
+        Return value
+    End Function
+
+    Private Shared Function FormatSize(value As Object) As String
+        ' -1 marks "no value", as folders do for Size. Both -1 and Nothing show as blank. The
+        ' value must be a boxed Long, or DirectCast throws.
+        If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
+            Return ""
+        End If
+        Return AppPathsRegistry.AppPathsSection.SizeToText(DirectCast(value, Long))
+    End Function
+
+    Private Shared Function FormatRawCount(value As Object) As String
+        If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
+            Return ""
+        End If
+        Return DirectCast(value, Long).ToString()
+    End Function
+
+    Private Shared Function FormatTime(value As Object) As String
+        If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
+            Return ""
+        End If
+        Return AppPathsRegistry.AppPathsSection.TimeToText(DirectCast(value, Long))
+    End Function
+
+    Private Shared Function FormatDuration(value As Object) As String
+        If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
+            Return ""
+        End If
+        Return AppPathsRegistry.AppPathsSection.DurationToText(DirectCast(value, Long))
+    End Function
+
+    Private Shared Function FormatVersion(value As Object) As String
+        If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
+            Return ""
+        End If
+        Return AppPathsRegistry.AppPathsSection.VersionToText(DirectCast(value, Long))
+    End Function
+
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
+    Public Structure NativeRecord
+        Public StructSize As Integer
+        Public Flags As UInteger
+        Public Handle As IntPtr
+        <MarshalAs(UnmanagedType.LPTStr)>
+        Public PathName As String
+        <MarshalAs(UnmanagedType.LPTStr)>
+        Public DisplayName As String
+        <MarshalAs(UnmanagedType.LPTStr)>
+        Public TypeName As String
+        <MarshalAs(UnmanagedType.LPTStr)>
+        Public Title As String
+        Public Attributes As Integer
+        Public IconHandle As IntPtr
+        Public IconIndex As IntPtr
+        <MarshalAs(UnmanagedType.LPTStr)>
+        Public Owner As String
+        Public Reserved1 As IntPtr
+        Public Reserved2 As UInteger
+        Public Reserved3 As IntPtr
+        Public Reserved4 As IntPtr
+    End Structure
+
+    Private Delegate Sub ThreadEndedSyncHandler(e As SyncEventArgs)
+End Class
