@@ -5,13 +5,14 @@ Imports System.Windows.Forms.DataVisualization.Charting
 Imports System.IO
 Imports System.IO.Compression
 
+Namespace ___codefort
 Partial Public NotInheritable Class MainForm
     Inherits Form
 
     ''' <summary>
     ''' These are Shared, so every MainForm instance sees the same result list and filter text.
     ''' </summary>
-    Private Shared _results As New List(Of ResultInfo)
+    Private Shared _results As List(Of ResultInfo) = SearchWorker.Results
     Private Shared _nameFilter As String
     Private Shared _extensionFilter As String
     Private Shared _folderFilter As String
@@ -161,7 +162,7 @@ Partial Public NotInheritable Class MainForm
         If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
             Return ""
         End If
-        Return AppPathsRegistry.AppPathsSection.VersionToText(DirectCast(value, Long))
+        Return FormatSizeKb(DirectCast(value, Long))
     End Function
 
     <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
@@ -188,5 +189,13 @@ Partial Public NotInheritable Class MainForm
         Public Reserved4 As IntPtr
     End Structure
 
+
+    Private Const SEE_MASK_INVOKEIDLIST As UInteger = &HC
+    Private Const SW_SHOW As Integer = 5
+
+    <DllImport("shell32.dll", CharSet:=CharSet.Auto)>
+    Private Shared Function ShellExecuteEx(ByRef info As NativeRecord) As Boolean
+    End Function
     Private Delegate Sub ThreadEndedSyncHandler(e As SyncEventArgs)
 End Class
+End Namespace

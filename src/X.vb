@@ -69,6 +69,10 @@ Friend NotInheritable Class NativeMethods
     Public Shared Function RegisterHotKey(hWnd As IntPtr, id As Integer, fsModifiers As Integer, vk As Integer) As Boolean
     End Function
 
+    <DllImport("User32.dll", EntryPoint:="DestroyIcon")>
+    Public Shared Function DestroyIcon(hIcon As IntPtr) As Boolean
+    End Function
+
     <DllImport("User32.dll", EntryPoint:="UnregisterHotKey")>
     Public Shared Function UnregisterHotKey(hWnd As IntPtr, id As Integer) As Boolean
     End Function
@@ -114,3 +118,14 @@ Public NotInheritable Class NetApi
         Friend ServerName As String
     End Structure
 End Class
+
+<StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
+Public Structure ShellFileInfo
+    Public hIcon As IntPtr
+    Public iIcon As Integer
+    Public dwAttributes As UInteger
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)>
+    Public szDisplayName As String
+    <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)>
+    Public szTypeName As String
+End Structure

@@ -7,14 +7,14 @@ Friend Module Program
     ''' clipboard, drag and drop and common dialogs.
     ''' </summary>
     <STAThread()>
-    Private Sub Main()
+    Sub Main()
         ' Both calls must run before the first window is created.
         ' SetCompatibleTextRenderingDefault throws InvalidOperationException once any window
         ' exists.
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
         ' This call blocks until the main form closes. Main then returns and the process ends.
-        Application.Run(New MainForm)
+        Application.Run(New ___codefort.MainForm)
     End Sub
 
 

@@ -14,6 +14,74 @@ Partial Public NotInheritable Class CenteredTextPanel
   Private drawBrush As SolidBrush = New SolidBrush(Color.Black)
   Private footText As String
   Dim sf As StringFormat = New StringFormat
+  Private m_icon As Image
+
+  Private Sub InitializeComponent()
+    DoubleBuffered = True
+    ResizeRedraw = True
+  End Sub
+
+  ''' <summary>
+  ''' The background runs from this color at the top to white at the bottom.
+  ''' </summary>
+  Public Property PaintGradientColor As Color
+    Get
+      Return m_color1
+    End Get
+    Set(value As Color)
+      m_color1 = value
+      Invalidate()
+    End Set
+  End Property
+
+  Public Property PaintBorderColor As Color
+    Get
+      Return m_color2
+    End Get
+    Set(value As Color)
+      m_color2 = value
+      Invalidate()
+    End Set
+  End Property
+
+  ''' <summary>
+  ''' Width of the border line; 0 draws none.
+  ''' </summary>
+  Public Property PaintBorder As Single
+    Get
+      Return m_gradient
+    End Get
+    Set(value As Single)
+      m_gradient = value
+      Invalidate()
+    End Set
+  End Property
+
+  Public Property PaintIcon As Image
+    Get
+      Return m_icon
+    End Get
+    Set(value As Image)
+      m_icon = value
+      Invalidate()
+    End Set
+  End Property
+
+  Protected Overrides Sub OnPaintBackground(e As PaintEventArgs)
+    MyBase.OnPaintBackground(e)
+    If Width <= 0 OrElse Height <= 0 Then Return
+    Using brush As New Drawing2D.LinearGradientBrush(ClientRectangle, m_color1, Color.White, Drawing2D.LinearGradientMode.Vertical)
+      e.Graphics.FillRectangle(brush, ClientRectangle)
+    End Using
+    If m_gradient > 0 Then
+      Using pen As New Pen(m_color2, m_gradient)
+        e.Graphics.DrawRectangle(pen, 0, 0, Width - 1, Height - 1)
+      End Using
+    End If
+    If m_icon IsNot Nothing Then
+      e.Graphics.DrawImage(m_icon, 4, (Height - m_icon.Height) \ 2)
+    End If
+  End Sub
 
   Protected Overrides Sub OnPaint(pe As PaintEventArgs)
 

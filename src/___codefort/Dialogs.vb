@@ -6,7 +6,7 @@ Namespace ___codefort
     	End Sub
 
     	Private Sub DeleteConfirmDialog_Load(ByVal sender As Object, ByVal e As EventArgs)
-    		Icon = My.Resources.MainIcon
+    		Icon = CSearcher.Properties.Resources.MainIcon
     		'File label fix for long names
     		Height = Height + _fileNameLabel.Height - 13
     	End Sub
@@ -45,7 +45,7 @@ Namespace ___codefort
     	End Sub
 
     	Private Sub RegexPatternsForm_Load(ByVal sender As Object, ByVal e As EventArgs)
-    		Icon = My.Resources.MainIcon
+    		Icon = CSearcher.Properties.Resources.MainIcon
     		' The tester indexes this list, so it must hold a color before any match is shown.
     		_highlightColors.Add(Color.Aqua)
     		_highlightColors.Add(Color.Aquamarine)

@@ -41,6 +41,27 @@ Namespace ___codefort
             Me.TargetList = listView
         End Sub
 
+        ''' <summary>
+        ''' The index of the result's icon in the list's image lists, adding it on first use.
+        ''' Files share one icon per extension; folders share one. Where the shell gives no icon,
+        ''' the placeholder file icon stands in. No icons at all gives -1.
+        ''' </summary>
+        Public Function GetImageIndex(ByVal result As CSearcher.ResultInfo, ByVal noIcons As Boolean) As Integer
+            If noIcons Then
+                Return -1
+            End If
+            Dim key As String = If(result.isfile, result.Ext.ToLower(), "<folder>")
+            Dim index As Integer = TargetList.SmallImageList.Images.IndexOfKey(key)
+            If index >= 0 Then
+                Return index
+            End If
+            Dim small As Icon = FileIconProvider.GetFileIcon(result.Path, True, Not result.isfile)
+            Dim large As Icon = FileIconProvider.GetFileIcon(result.Path, False, Not result.isfile)
+            TargetList.SmallImageList.Images.Add(key, If(small, CSearcher.Properties.Resources.file16x16))
+            TargetList.LargeImageList.Images.Add(key, If(large, CSearcher.Properties.Resources.file32x32))
+            Return TargetList.SmallImageList.Images.IndexOfKey(key)
+        End Function
+
     End Class
 
 End Namespace

@@ -33,5 +33,14 @@ Partial Public NotInheritable Class LabeledTextBox
         Controls.Add(ValueTextBox)
 
     End Sub
+
+    ''' <summary>
+    ''' Only digits and control keys such as Backspace are typed into the box.
+    ''' </summary>
+    Private Sub TextBox_KeyPress(sender As Object, e As KeyPressEventArgs)
+        If Not Char.IsDigit(e.KeyChar) AndAlso Not Char.IsControl(e.KeyChar) Then
+            e.Handled = True
+        End If
+    End Sub
 End Class
 End Namespace

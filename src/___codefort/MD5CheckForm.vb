@@ -52,7 +52,7 @@ Namespace ___codefort
             ' Maximum of 3, and under 1 MiB in total the Maximum is 0.
             Me.statusProgressBarHN2.Maximum = Convert.ToInt32(size \ 1048576)
 
-            Me.label_BigDelete.Text = "Processing " & Results.Count & " files (" & AppPathsRegistry.AppPathsSection.DirSize(size) & ")"
+            Me.label_BigDelete.Text = "Processing " & Results.Count & " files (" & AppPathsRegistry.AppPathsSection.SizeToText(size) & ")"
             Dim th As New Thread(AddressOf explore)
             th.Start()
 
@@ -202,7 +202,7 @@ Namespace ___codefort
                     End If
                 End If
 
-                Me.label_CurrentFileSize.Text = "Current file size: " & AppPathsRegistry.AppPathsSection.DirSize(_fileSize)
+                Me.label_CurrentFileSize.Text = "Current file size: " & AppPathsRegistry.AppPathsSection.SizeToText(_fileSize)
 
                 ' The current-file bar also counts whole MiB, so a file under 1 MiB gives a
                 ' Maximum of 0.

@@ -8,15 +8,15 @@ Namespace ___codefort
 
     #Region "MenuStrip"
       Private Sub SetSearchingState()
-        ' Every input that shapes the query is disabled and the Cancel button is shown instead of
+        ' Every input that shapes the query is disabled and the Stop button is enabled instead of
         ' Search. The disabled Search button is what OnBeforeSorting and OnColumnClick check.
-        ShellNative.EnableDisableMenuStrip(Handle, ShellNative.ShellFlags.Disabled)
-        buttonToggleSearchOptions.Enabled = False
-        buttonToggleExcludeOptions.Enabled = False
-        buttonPause.Enabled = False
-        toolStripProgressBar.Style = ProgressBarStyle.Marquee
-        toolStripProgressBar.Text = ("Searching...")
-        toolStripProgressBar.ProgressColor = Color.DimGray
+        ShellNative.SetProgressState(Handle, ShellNative.ShellFlags.Indeterminate)
+        ComboBoxExtendedSearchPatternMode.Enabled = False
+        PatternOptionControl1.Enabled = False
+        PatternOptionControl2.Enabled = False
+        pbProgressBar.Style = ProgressBarStyle.Marquee
+        pbProgressBar.Text = ("Searching...")
+        pbProgressBar.ProgressColor = Color.DimGray
         ' The duplicate-name and duplicate-hash filters are cleared along with being disabled, so
         ' none of them is active on the new results.
         _duplicateNameCheck.Checked = False
@@ -25,62 +25,59 @@ Namespace ___codefort
         _duplicateHashCheck.Enabled = False
         _excludeFiles.Enabled = False
         _excludeFolders.Enabled = False
-        searchDirs.Enabled = False
-        searchForLabel.Enabled = False
-        searchNameNotLike.Enabled = False
-        pathFilter.Enabled = False
-        searchNameLike.Enabled = False
-        matchWholeWordsCB.Enabled = False
-        useRegexCB.Enabled = False
-        sizeFilterCombobox.Enabled = False
-        folderList.Enabled = False
-        numericUpDownSize.Enabled = False
-        dateModifiedLabel.Enabled = False
-        accessedLabel.Enabled = False
-        buttonFromCreated.Enabled = False
-        buttonFromModified.Enabled = False
-        ignoreFilesCB.Enabled = False
-        useRegexCB.Enabled = False
-        buttonFromAccessed.Enabled = False
-        ignoreFoldersCB.Enabled = False
-        buttonToCreated.Enabled = False
-        buttonToModified.Enabled = False
-        searchForFileTypes.Enabled = False
-        ignoreFilesCB.Enabled = False
-        buttonToAccessed.Enabled = False
-        searchNameList.Enabled = False
-        searchNameEndsWith.Enabled = False
-        searchNameStartsWith.Enabled = False
-        searchNameContains.Enabled = False
-        matchCaseCB.Enabled = False
-        multimediaCB.Enabled = False
-        optionsLabel.Enabled = False
-        accountLabel.Enabled = False
-        dateCreatedLabel.Enabled = False
-        hashLabel.Enabled = False
-        sizeLabel.Enabled = False
-        minSizeUpDown.Enabled = False
-        maxSizeUpDown.Enabled = False
-        dateFromPicker.Enabled = False
-        dateToPicker.Enabled = False
-        buttonAddFolder.Enabled = False
-        buttonBrowseFolder.Enabled = False
-        buttonClearFolders.Enabled = False
-        buttonSaveResults.Enabled = False
-        buttonLoadResults.Enabled = False
-        buttonExport.Enabled = False
-        statusPanel.Enabled = True
-        buttonSearch.Visible = False
-        buttonSearch.Enabled = False
-        buttonCancel.Visible = True
-        searchFilesCheck.Enabled = False
-        searchFoldersCheck.Enabled = False
-        buttonCreateVolFromMemory.Enabled = False
-        buttonCreateVolFromMemoryDeep.Enabled = False
-        buttonCreateDbFromMemory.Enabled = False
-        buttonCreateDbFromMemoryDeep.Enabled = False
-        buttonDeleteMemory.Enabled = False
-        buttonViewMemory.Enabled = False
+        tbLastSearchDirs.Enabled = False
+        SearchOptionControl1.Enabled = False
+        SearchOptionControl2.Enabled = False
+        SearchOptionControl3.Enabled = False
+        SearchOptionControl4.Enabled = False
+        StopSearchButtonMS_toolstrip.Enabled = False
+        FolderBrowserDialogUtilitiesMenu.Enabled = False
+        FolderBrowserDialog.Enabled = False
+        FolderOptionsControl.Enabled = False
+        IncludeSubDirsCheckbox.Enabled = False
+        SearchPatternComboBox.Enabled = False
+        NewerThanCheckBox.Enabled = False
+        NewerThanDate.Enabled = False
+        ExcludeFilesCheckbox.Enabled = False
+        ExcludeFilesComboBox.Enabled = False
+        AddFilesToExcludeList.Enabled = False
+        ComboBoxExcludeNamePatternMode.Enabled = False
+        ExcludeFoldersCheckbox.Enabled = False
+        ExcludeFoldersComboBox.Enabled = False
+        addFoldersToExcludeList.Enabled = False
+        ComboBoxExcludeSubFolderPatternMode.Enabled = False
+        OlderThanCheckBox.Enabled = False
+        OlderThanDate.Enabled = False
+        newerthanCreatedCheckBox.Enabled = False
+        newerthanCreatedDate.Enabled = False
+        olderthanCreatedCheckBox.Enabled = False
+        olderthanCreatedDate.Enabled = False
+        newerthanAccessedCheckBox.Enabled = False
+        newerthanAccessedDate.Enabled = False
+        olderthanAccessedCheckBox.Enabled = False
+        olderthanAccessedDate.Enabled = False
+        ContainsCheckBox.Enabled = False
+        TextBox1.Enabled = False
+        MyAsciiCheckBox.Enabled = False
+        MyUnicodeCheckBox.Enabled = False
+        uCase.Enabled = False
+        notContainsCheckBox.Enabled = False
+        notTextBox1.Enabled = False
+        notAsciiCheckBox.Enabled = False
+        notUnicodeCheckBox.Enabled = False
+        uCaseNot.Enabled = False
+        StopButton.Enabled = True
+        PlayPauseSearchButton.Visible = False
+        PlayPauseSearchButton.Enabled = False
+        PauseSearchButtonMS_toolstrip.Visible = True
+        m_CheckBoxShowFiles.Enabled = False
+        m_CheckBoxShowDir.Enabled = False
+        LargerThanCheckBox.Enabled = False
+        SmallerCheckBox.Enabled = False
+        TextBox2.Enabled = False
+        ComboBox2.Enabled = False
+        TextBox3.Enabled = False
+        ComboBox1.Enabled = False
       End Sub
 
       Public Shared Function FormatSizeKb(ByVal a As Long) As String
@@ -172,39 +169,39 @@ Namespace ___codefort
 
       Private Sub HandleComboKeyDown(ByVal b As Object, ByVal c As KeyEventArgs)
         ' Enter in the folder combo adds that folder instead of starting a search.
-        If c.KeyCode = Keys.Enter AndAlso Not b Is searchDirs Then
+        If c.KeyCode = Keys.Enter AndAlso Not b Is tbLastSearchDirs Then
           OnStartSearchClick(Nothing, Nothing)
         End If
 
-        If c.KeyCode = Keys.Enter AndAlso b Is searchDirs Then
+        If c.KeyCode = Keys.Enter AndAlso b Is tbLastSearchDirs Then
           buttonSetSearchFolder_Click(Nothing, Nothing)
         End If
 
         ' Delete removes a history entry only while the dropdown is open with an item selected.
         ' Pressing Delete while editing the text leaves the saved lists alone.
-        If c.KeyCode = Keys.Delete AndAlso b Is searchForFileTypes AndAlso
-            searchForFileTypes.DroppedDown AndAlso
-           searchForFileTypes.SelectedIndex >= 0 Then
-          RemoveSelectedEntry(searchForFileTypes, Configuration.listLastPatterns)
+        If c.KeyCode = Keys.Delete AndAlso b Is SearchPatternComboBox AndAlso
+            SearchPatternComboBox.DroppedDown AndAlso
+           SearchPatternComboBox.SelectedIndex >= 0 Then
+          RemoveSelectedEntry(SearchPatternComboBox, Configuration.listLastPatterns)
         End If
-        If c.KeyCode = Keys.Delete AndAlso b Is ignoreFilesCB AndAlso
-           ignoreFilesCB.DroppedDown AndAlso
-           ignoreFilesCB.SelectedIndex >= 0 Then
-          RemoveSelectedEntry(ignoreFilesCB, Configuration.listLastExcludesFiles)
+        If c.KeyCode = Keys.Delete AndAlso b Is ExcludeFilesComboBox AndAlso
+           ExcludeFilesComboBox.DroppedDown AndAlso
+           ExcludeFilesComboBox.SelectedIndex >= 0 Then
+          RemoveSelectedEntry(ExcludeFilesComboBox, Configuration.listLastExcludesFiles)
         End If
-        If c.KeyCode = Keys.Delete AndAlso b Is ignoreFoldersCB AndAlso
-           ignoreFoldersCB.DroppedDown AndAlso
-            ignoreFoldersCB.SelectedIndex >= 0 Then
-          RemoveSelectedEntry(ignoreFoldersCB, Configuration.listLastExcludesFolders)
+        If c.KeyCode = Keys.Delete AndAlso b Is ExcludeFoldersComboBox AndAlso
+           ExcludeFoldersComboBox.DroppedDown AndAlso
+            ExcludeFoldersComboBox.SelectedIndex >= 0 Then
+          RemoveSelectedEntry(ExcludeFoldersComboBox, Configuration.listLastExcludesFolders)
         End If
         If c.KeyCode = Keys.Delete AndAlso
-            b Is searchDirs AndAlso
-           searchDirs.DroppedDown AndAlso
-           searchDirs.SelectedIndex >= 0 Then
-          RemoveSelectedEntry(searchDirs, Configuration.listLastSearchDirs)
+            b Is tbLastSearchDirs AndAlso
+           tbLastSearchDirs.DroppedDown AndAlso
+           tbLastSearchDirs.SelectedIndex >= 0 Then
+          RemoveSelectedEntry(tbLastSearchDirs, Configuration.listLastSearchDirs)
         End If
 
-        If c.KeyCode = Keys.Delete AndAlso b Is folderList Then
+        If c.KeyCode = Keys.Delete AndAlso b Is FolderBrowserDialog Then
           OnRemoveFolderClick(Me, Nothing)
         End If
       End Sub
@@ -262,33 +259,33 @@ Namespace ___codefort
       Private Sub EnsureFirstOptionChecked(ByVal b As Object, ByVal E As EventArgs)
         ' At least one of files or folders always stays checked. Re-checking raises CheckedChanged
         ' again, but the condition is then false, so it does not loop.
-        If (searchFilesCheck.Checked = False AndAlso searchFoldersCheck.Checked = False) Then
-          searchFoldersCheck.Checked = Not searchFoldersCheck.Checked
+        If (m_CheckBoxShowFiles.Checked = False AndAlso m_CheckBoxShowDir.Checked = False) Then
+          m_CheckBoxShowDir.Checked = Not m_CheckBoxShowDir.Checked
         End If
       End Sub
 
       Private Sub EnsureSecondOptionChecked(ByVal b As Object, ByVal E As EventArgs)
-        If (searchFilesCheck.Checked = False AndAlso searchFoldersCheck.Checked = False) Then
-          searchFilesCheck.Checked = Not searchFilesCheck.Checked
+        If (m_CheckBoxShowFiles.Checked = False AndAlso m_CheckBoxShowDir.Checked = False) Then
+          m_CheckBoxShowFiles.Checked = Not m_CheckBoxShowFiles.Checked
         End If
       End Sub
       Private Sub ClearRecentItems(ByVal b As Object, ByVal E As EventArgs)
-        folderList.Items.Clear()
+        FolderBrowserDialog.Items.Clear()
         RefreshFolderList(Me, Nothing)
       End Sub
       Private Sub TogglePanel(ByVal sender As Object, ByVal e As EventArgs)
         ' ImageIndex 38 marks the panel as shown. The panel and the results box move by the same
         ' 128 pixels in opposite directions, so their combined height stays constant, and both
         ' branches must stay mirror images.
-        If (ButtonShowHideInfoPanel.ImageIndex = 38) Then
+        If (olvColumnHeaderDate.ImageIndex = 38) Then
           Me.panelInfoOutput.Height = CInt(Me.panelInfoOutput.Height - 128)
-          ButtonShowHideInfoPanel.ImageIndex = 39
+          olvColumnHeaderDate.ImageIndex = 39
           Me.groupboxResults.Location = New Point(Me.groupboxResults.Location.X, Me.groupboxResults.Location.Y - 128)
           Me.groupboxResults.Height = CInt(Me.groupboxResults.Height + 128)
           Me.panelInfoOutput.Visible = False
         Else
           Me.panelInfoOutput.Height = CInt(Me.panelInfoOutput.Height + 128)
-          ButtonShowHideInfoPanel.ImageIndex = 38
+          olvColumnHeaderDate.ImageIndex = 38
           Me.groupboxResults.Location = New Point(Me.groupboxResults.Location.X,
           Me.groupboxResults.Location.Y + 128)
           Me.groupboxResults.Height = CInt(Me.groupboxResults.Height - 128)
@@ -297,6 +294,7 @@ Namespace ___codefort
       End Sub
       Private Sub ApplyResultFilter(ByVal b As Object, ByVal E As EventArgs)
 
+        CountDuplicates()
         ' The filter texts are stored upper-cased.
         _nameFilter = searchNameLike.Text.ToUpper()
         _extensionFilter = searchNameNotLike.Text.ToUpper()
@@ -305,13 +303,13 @@ Namespace ___codefort
         ' Filtering is switched off only when all three texts are empty and all four checkboxes
         ' are clear.
         If _nameFilter.Length = 0 AndAlso _folderFilter.Length = 0 AndAlso _extensionFilter.Length = 0 AndAlso Not _duplicateNameCheck.Checked AndAlso Not _duplicateHashCheck.Checked AndAlso Not _excludeFolders.Checked AndAlso Not _excludeFiles.Checked Then
-          resultsListView.UseFiltering = False
+          olvSearchResults.UseFiltering = False
         Else
-          resultsListView.ModelFilter = New BrightIdeasSoftware.ModelFilter(AddressOf MatchesFilter)
-          resultsListView.UseFiltering = True
+          olvSearchResults.ModelFilter = New BrightIdeasSoftware.ModelFilter(AddressOf MatchesFilter)
+          olvSearchResults.UseFiltering = True
         End If
 
-        If resultsListView.IsFiltering Then
+        If olvSearchResults.IsFiltering Then
           ' The caption and menu button are changed only when the filtering state differs from the
           ' current caption.
           If Not groupboxResults.Text = "Results (filtered)" Then
@@ -331,22 +329,22 @@ Namespace ___codefort
       Private Sub InitializeResultList()
 
         'Added support for editable primary column
-        resultsListView.CellEditActivation = BrightIdeasSoftware.ObjectListView.CellEditActivateMode.SingleClick
-        AddHandler resultsListView.CellEditFinishing, AddressOf OnCellEditFinishing
-        resultsListView.ShowItemToolTips = True
-        AddHandler resultsListView.CellToolTipShowing, AddressOf OnToolTipShowing
-        resultsListView.SetObjects(GetQueryResultsItems())
-        resultsListView.ShowGroups = False
+        olvSearchResults.CellEditActivation = BrightIdeasSoftware.ObjectListView.CellEditActivateMode.SingleClick
+        AddHandler olvSearchResults.CellEditFinishing, AddressOf OnCellEditFinishing
+        olvSearchResults.ShowItemToolTips = True
+        AddHandler olvSearchResults.CellToolTipShowing, AddressOf OnToolTipShowing
+        olvSearchResults.SetObjects(GetResultsCopy())
+        olvSearchResults.ShowGroups = False
         columnAccessed.IsVisible = False
 
         'Make the results ListView draggable
-        resultsListView.DragSource = New ResultDragSource()
+        olvSearchResults.DragSource = New ResultDragSource()
 
         ' Rows that tie on the primary sort column are ordered by name, ascending.
-        resultsListView.SecondarySortColumn = _nameColumn
-        resultsListView.SecondarySortOrder = SortOrder.Ascending
+        olvSearchResults.SecondarySortColumn = _nameColumn
+        olvSearchResults.SecondarySortOrder = SortOrder.Ascending
 
-        _iconProvider = New ImageListBinder(resultsListView)
+        _iconProvider = New ImageListBinder(olvSearchResults)
         _nameColumn.ImageGetter = New BrightIdeasSoftware.ImageGetterDelegate(AddressOf GetIcon)
         UpdateSizeFormat()
 
@@ -403,10 +401,10 @@ Namespace ___codefort
       End Sub
 
       Private Sub OnBeforeSorting(ByVal sender As Object, ByVal e As BrightIdeasSoftware.BeforeSortingEventArgs)
-        ' buttonSearch is disabled for the whole search by SetSearchingState, so it acts as the
+        ' PlayPauseSearchButton is disabled for the whole search by SetSearchingState, so it acts as the
         ' "searching" flag. Sorting is refused during that time, and OnColumnClick shows the
         ' warning under the same condition.
-        If Not buttonSearch.Enabled Then
+        If Not PlayPauseSearchButton.Enabled Then
           e.Canceled = True
         End If
       End Sub
@@ -415,10 +413,10 @@ Namespace ___codefort
 
         ' The shared builder is emptied by resetting its length instead of being replaced.
         _statusText.Length = 0
-        _statusText.Append(resultsListView.SelectedIndices.Count.ToString() & " of " & resultsListView.Items.Count & " objects")
+        _statusText.Append(olvSearchResults.SelectedIndices.Count.ToString() & " of " & olvSearchResults.Items.Count & " objects")
 
         'Enable/Disable open sort menu items
-        If (resultsListView.SelectedIndices.Count > 0) Then
+        If (olvSearchResults.SelectedIndices.Count > 0) Then
           openMenuItem.Enabled = True
           openFolderMenuItem.Enabled = True
           openWithMenuItem.Enabled = True
@@ -432,7 +430,7 @@ Namespace ___codefort
 
 
         'Display the size of the current selections.
-        If (resultsListView.SelectedIndices.Count > 0) Then
+        If (olvSearchResults.SelectedIndices.Count > 0) Then
           copyNameMenuItem.Enabled = True
           copyPathMenuItem.Enabled = True
           copyFolderMenuItem.Enabled = True
@@ -444,18 +442,18 @@ Namespace ___codefort
           _selectedSize = 0
           ' The selected indices are copied to an array first, and each one is then resolved to
           ' its model object.
-          Dim selection As Integer() = New Integer(resultsListView.SelectedIndices.Count - 1) {}
-          resultsListView.SelectedIndices.CopyTo(selection, 0)
+          Dim selection As Integer() = New Integer(olvSearchResults.SelectedIndices.Count - 1) {}
+          olvSearchResults.SelectedIndices.CopyTo(selection, 0)
 
           For i As Integer = 0 To selection.Length - 1
-            Dim meh As CSearcher.ResultInfo = CType(resultsListView.GetModelObject(selection(i)), CSearcher.ResultInfo)
+            Dim meh As CSearcher.ResultInfo = CType(olvSearchResults.GetModelObject(selection(i)), CSearcher.ResultInfo)
             ' Only positive sizes are added, so entries without a size do not lower the total.
             If (meh.Size > 0) Then
               _selectedSize = _selectedSize + meh.Size
             End If
           Next
 
-          _statusText.Append(", Size: " & AppPathsRegistry.AppPathsSection.FormatBytes(_selectedSize))
+          _statusText.Append(", Size: " & AppPathsRegistry.AppPathsSection.SizeToText(_selectedSize))
         Else
           copyNameMenuItem.Enabled = False
           copyPathMenuItem.Enabled = False
@@ -481,7 +479,7 @@ Namespace ___codefort
       End Sub
 
       Private Sub OnColumnClick(ByVal sender As Object, ByVal e As ColumnClickEventArgs)
-        If Not buttonSearch.Enabled Then
+        If Not PlayPauseSearchButton.Enabled Then
           MessageBox.Show("Sorting is not available while searching!", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Warning)
         End If
       End Sub
@@ -507,14 +505,14 @@ Namespace ___codefort
         Dim SysTimeOut As System.TimeSpan = New System.TimeSpan(0, 0, 2)
 
         ' A menu is built only for a right-click with at least one row selected.
-        If (E.Button = MouseButtons.Right AndAlso resultsListView.SelectedIndices.Count >= 1) Then
+        If (E.Button = MouseButtons.Right AndAlso olvSearchResults.SelectedIndices.Count >= 1) Then
 
           Dim IsSomethingDeleted As Boolean = False
 
           'Check for non existing file/folder and remove them from the results
           Dim SysTimeOutEnd As System.TimeSpan
           Dim SysDateNow As Date = System.DateTime.Now
-          Dim SelObjects As IList = resultsListView.SelectedObjects
+          Dim SelObjects As IList = olvSearchResults.SelectedObjects
           Dim MyRes As Object
           For Each MyRes In SelObjects
 
@@ -571,10 +569,10 @@ Namespace ___codefort
             ' The list is rebuilt from _results and the earlier selection is reapplied. Objects
             ' that were removed simply do not get selected again, and if none are left, no menu is
             ' shown.
-            resultsListView.SetObjects(GetQueryResultsItems())
-            resultsListView.SelectObjects(SelObjects)
+            olvSearchResults.SetObjects(GetResultsCopy())
+            olvSearchResults.SelectObjects(SelObjects)
           End If
-          If (resultsListView.SelectedIndices.Count = 0) Then
+          If (olvSearchResults.SelectedIndices.Count = 0) Then
             Exit Sub
           End If
 
@@ -584,8 +582,8 @@ Namespace ___codefort
 
           ' Open with, Edit and Run as entries appear only for a single selection that passed the
           ' check as a file. Matched is then 1.
-          If (resultsListView.SelectedIndices.Count = 1) Then
-            Dim resultInfoItems As CSearcher.ResultInfo = CType(resultsListView.SelectedObject, CSearcher.ResultInfo)
+          If (olvSearchResults.SelectedIndices.Count = 1) Then
+            Dim resultInfoItems As CSearcher.ResultInfo = CType(olvSearchResults.SelectedObject, CSearcher.ResultInfo)
 
             Dim Info As New ProcessStartInfo()
             Info.FileName = resultInfoItems.Path
@@ -673,7 +671,7 @@ Namespace ___codefort
 
           ' The text-viewer, hex and MD5 entries need every selected item to be a checked,
           ' existing file.
-          If (Matched > 0 AndAlso Matched = resultsListView.SelectedIndices.Count) Then
+          If (Matched > 0 AndAlso Matched = olvSearchResults.SelectedIndices.Count) Then
             If IO.File.Exists(System.Environment.GetEnvironmentVariable("windir") & "\system32\notepad.exe") Then
               item = New ToolStripMenuItem("Open with Notepad")
               AddHandler item.Click, New System.EventHandler(AddressOf buttonLastOpen_Click)
@@ -739,7 +737,7 @@ Namespace ___codefort
                 Or (Keys.C)), Keys)
           menu.Items.Add(item)
 
-          If (resultsListView.SelectedIndices.Count = 1) Then
+          If (olvSearchResults.SelectedIndices.Count = 1) Then
             item = New ToolStripMenuItem("Rename")
             AddHandler item.Click, New System.EventHandler(AddressOf buttonLastRename_Click)
             item.ShortcutKeys = Keys.F2

@@ -183,14 +183,14 @@ Namespace ___codefort
                     'clear folder list
                     FolderBrowserDialog.Items.Clear()
                     For Each fol As String In dlg.listIncludedFolders
-                        AddFolderToSearchList(fol, False)
+                        AddSearchFolder(fol)
                     Next
                 End If
 
                 If dlg.listExcludedFolders.Count > 0 Then
                     'add excluded folders
                     For Each fol As String In dlg.listExcludedFolders
-                        AddFolderToSearchList(fol, False)
+                        AddSearchFolder(fol)
                     Next
                 End If
 
@@ -318,7 +318,7 @@ Namespace ___codefort
 
                 If Not NoSaveOptionsCheckBox.Checked Then
                     'remember the options used last time
-                    SaveSearchOptions(Me, Nothing)
+                    SaveSettings()
                 End If
 
 
@@ -486,8 +486,8 @@ Namespace ___codefort
                 'max results and subfolder depth options
                 Dim maxNumberofResults As Int32 = Int32.MaxValue - 1
                 Try
-                    If Not MaxResultsInput.InputTextBox.Text = "0" AndAlso Not MaxResultsInput.InputTextBox.Text = "" Then
-                        maxNumberofResults = Convert.ToInt32(MaxResultsInput.InputTextBox.Text) - 1
+                    If Not MaxResultsInput.ValueTextBox.Text = "0" AndAlso Not MaxResultsInput.ValueTextBox.Text = "" Then
+                        maxNumberofResults = Convert.ToInt32(MaxResultsInput.ValueTextBox.Text) - 1
                     End If
                 Catch
                     MessageBox.Show("Error processing ""Keep max results""", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -496,9 +496,9 @@ Namespace ___codefort
                 'subfolder depth
                 Dim maxFolderDepth As Int32 = Int32.MaxValue - 1
                 Try
-                    If Not MaxDepthInput.InputTextBox.Text = "0" AndAlso Not MaxDepthInput.InputTextBox.Text = "" Then
+                    If Not MaxDepthInput.ValueTextBox.Text = "0" AndAlso Not MaxDepthInput.ValueTextBox.Text = "" Then
                         ' Unlike the result count, the depth is not reduced by one.
-                        maxFolderDepth = Convert.ToInt32(MaxDepthInput.InputTextBox.Text)
+                        maxFolderDepth = Convert.ToInt32(MaxDepthInput.ValueTextBox.Text)
                     End If
                 Catch
                     MessageBox.Show("Error processing ""Keep max subfolder depth""", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

@@ -247,7 +247,7 @@ Namespace ___codefort
             label1_Files.Text = "Files: " + (Results.Count - _folderCount).ToString
             label_Folders.Text = "Folders: " + _folderCount.ToString
             label_LongPaths.Text = "Long path names: " + _longPathCount.ToString
-            label_TotalSize.Text = "Total Size: " + AppPathsRegistry.AppPathsSection.aab(_totalSize)
+            label_TotalSize.Text = "Total Size: " + AppPathsRegistry.AppPathsSection.SizeToText(_totalSize)
 
         End Sub
         Private Sub ShowLargestItems(itemCount As Integer)
@@ -422,5 +422,28 @@ Namespace ___codefort
 
         End Sub
 
+    End Class
+
+    ''' <summary>
+    ''' Collects results and gives the largest of them.
+    ''' </summary>
+    Public NotInheritable Class ResultAggregator
+        Private ReadOnly _count As Integer
+        Private ReadOnly _items As New List(Of ResultInfo)
+
+        Public Sub New(ByVal count As Integer)
+            _count = count
+        End Sub
+
+        Public Sub gx(ByVal item As ResultInfo)
+            _items.Add(item)
+        End Sub
+
+        ''' <summary>
+        ''' A new list of at most count items, largest first.
+        ''' </summary>
+        Public Function ho() As List(Of ResultInfo)
+            Return _items.OrderByDescending(Function(r) r.Size).Take(_count).ToList()
+        End Function
     End Class
 End Namespace

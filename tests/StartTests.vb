@@ -1,0 +1,40 @@
+Imports ___codefort
+
+Public Class StartTests
+    Implements IDisposable
+
+    Private ReadOnly _support As New TestSupport()
+
+    <Fact>
+    Public Sub ClosingSavesTheConfigurationAndTheNextStartRestoresIt()
+        Dim first As New MainForm()
+        first.Show()
+        first.WindowState = FormWindowState.Normal
+        first.Bounds = New Drawing.Rectangle(40, 50, 900, 650)
+        first.IncludeSubDirsCheckbox.Checked = False
+        first.ComboBoxExtendedSearchPatternMode.SelectedIndex = 2
+        first.TextBox2.Text = "123"
+        first.ComboBox2.SelectedIndex = 3
+        first.SearchAdvancedTabControl.SelectedIndex = 1
+        first.Configuration.listLastPatterns.Add("*.log")
+        first.Configuration.listLastSearchDirs.Add("/tmp|/var")
+        first.Close()
+        Assert.True(File.Exists(CSearcher.SettingsStore.SettingsFile))
+
+        Dim second As New MainForm()
+        second.Show()
+        Assert.Equal(New Drawing.Rectangle(40, 50, 900, 650), second.Bounds)
+        Assert.False(second.IncludeSubDirsCheckbox.Checked)
+        Assert.Equal(2, second.ComboBoxExtendedSearchPatternMode.SelectedIndex)
+        Assert.Equal("123", second.TextBox2.Text)
+        Assert.Equal(3, second.ComboBox2.SelectedIndex)
+        Assert.Equal(1, second.SearchAdvancedTabControl.SelectedIndex)
+        Assert.Equal("*.log", second.SearchPatternComboBox.Text)
+        Assert.Equal(New Object() {"/tmp|/var"}, second.tbLastSearchDirs.Items.Cast(Of Object)().ToArray())
+        second.Close()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _support.Dispose()
+    End Sub
+End Class
