@@ -25,15 +25,26 @@ Public Class TestSupport
     ''' </summary>
     Private Sub CloseDialogs(sender As Object, e As EventArgs) Handles _dialogTimer.Tick
         For Each open As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If open.Modal AndAlso open.GetType().Name.Contains("MessageBox") Then
-                Messages.Add(open.Controls.Cast(Of Control)().Select(Function(c) c.Text).Aggregate("", Function(a, b) a & b & " "))
+            If Not open.Modal OrElse Not open.Visible Then Continue For
+            If open.GetType().Name.Contains("MessageBox") Then
+                ' Mono's message box draws its text itself and keeps it in this field.
+                Messages.Add(CStr(open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(open)))
                 open.DialogResult = If(AnswerYes, DialogResult.Yes, DialogResult.OK)
-                open.Close()
+            ElseIf OnDialog IsNot Nothing AndAlso Not Answered.Contains(open) Then
+                Answered.Add(open)
+                OnDialog(open)
+            ElseIf TypeOf open Is FolderPickerForm Then
+                open.DialogResult = DialogResult.Cancel
             End If
         Next
     End Sub
 
     Public AnswerYes As Boolean
+    ''' <summary>
+    ''' Called once for each other modal dialog, to answer it as the test's user would.
+    ''' </summary>
+    Public OnDialog As Action(Of Form)
+    Private ReadOnly Answered As New HashSet(Of Form)
 
     Public Function MakeFile(relative As String, Optional content As String = "") As String
         Dim full As String = Path.Combine(Root, relative)

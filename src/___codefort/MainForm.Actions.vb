@@ -190,8 +190,6 @@ Namespace ___codefort
             Select Case e.KeyCode
                 Case Keys.Enter
                     OpenSelectedItems(Me, Nothing)
-                Case Keys.F2
-                    buttonLastRename_Click(Me, Nothing)
                 Case Keys.Delete
                     ' Shift+Delete preselects permanent deletion, as a String sender asks.
                     OnRemoveResultsClick(If(e.Shift, CObj("permanent"), Nothing), Nothing)

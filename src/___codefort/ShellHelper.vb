@@ -65,12 +65,23 @@ Namespace ___codefort
             Sub SetProgressState(ByVal hwnd As IntPtr, ByVal flags As ShellFlags)
         End Interface
 
+        <Runtime.InteropServices.DllImport("ole32.dll")>
+        Private Shared Function CoCreateInstance(ByRef clsid As Guid, ByVal outer As IntPtr, ByVal context As Integer, ByRef iid As Guid, ByRef instance As IntPtr) As Integer
+        End Function
+
+        Private Const CLSCTX_INPROC_SERVER As Integer = 1
         Private Shared _taskbar As ITaskbarList3
 
         Public Shared Sub SetProgressState(ByVal handle As IntPtr, ByVal state As ShellFlags)
             Try
                 If _taskbar Is Nothing Then
-                    _taskbar = CType(Activator.CreateInstance(Type.GetTypeFromCLSID(New Guid("56FDF344-FD6D-11d0-958A-006097C9A090"))), ITaskbarList3)
+                    Dim clsid As New Guid("56FDF344-FD6D-11d0-958A-006097C9A090")
+                    Dim iid As Guid = GetType(ITaskbarList3).GUID
+                    Dim instance As IntPtr
+                    If CoCreateInstance(clsid, IntPtr.Zero, CLSCTX_INPROC_SERVER, iid, instance) <> 0 Then
+                        Return
+                    End If
+                    _taskbar = CType(Runtime.InteropServices.Marshal.GetObjectForIUnknown(instance), ITaskbarList3)
                     _taskbar.HrInit()
                 End If
                 _taskbar.SetProgressState(handle, state)

@@ -1,5 +1,5 @@
 /*
- * Stand-in for the Windows DLLs CSearcher calls through DllImport: User32.dll, Shlwapi.dll,
+ * Stand-in for the Windows DLLs CSearcher calls through DllImport: User32.dll, Shlwapi.dll, ole32.dll,
  * shell32.dll and Netapi32.dll. Mono's dllmap (dllmap.config) points those names at this
  * library (libwinapi.so). Strings arrive as UTF-8 char* (Mono's CharSet.Auto on Linux).
  * Where Linux has a plain equivalent it does the work (PathFileExists, deleting to the
@@ -246,4 +246,12 @@ int SHFileOperation(ShFileOpStruct *op)
     rc = p && *p ? delete_one(p, (op->fFlags & FOF_ALLOWUNDO) != 0) : 2;
     op->fAnyOperationsAborted = rc != 0;
     return rc;
+}
+
+/* ---- ole32 ---- */
+/* No COM classes here (the taskbar's progress object among them): REGDB_E_CLASSNOTREG. */
+int CoCreateInstance(void *clsid, void *outer, int context, void *iid, void **instance)
+{
+    *instance = 0;
+    return (int)0x80040154;
 }
