@@ -63,7 +63,7 @@ Partial Public NotInheritable Class MainForm
                 Return False
             End If
             ' A hash counted once, or not counted at all, hides the row.
-            If DirectCast(_md5Counts(result.MD5), Integer) <= 1 Then
+            If result.MD5 Is Nothing OrElse DirectCast(_md5Counts(result.MD5), Integer) <= 1 Then
                 Return False
             End If
         End If

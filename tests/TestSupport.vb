@@ -29,7 +29,7 @@ Public Class TestSupport
             If open.GetType().Name.Contains("MessageBox") Then
                 ' Mono's message box draws its text itself and keeps it in this field.
                 Messages.Add(CStr(open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(open)))
-                open.DialogResult = If(AnswerYes, DialogResult.Yes, DialogResult.OK)
+                open.DialogResult = If(AnswerYes, DialogResult.Yes, DialogResult.No)
             ElseIf OnDialog IsNot Nothing AndAlso Not Answered.Contains(open) Then
                 Answered.Add(open)
                 OnDialog(open)
