@@ -94,3 +94,13 @@ Public Class TestSupport
         End Try
     End Sub
 End Class
+
+Public Module FormHandlers
+    ''' <summary>
+    ''' Runs one of the form's menu handlers, as the right-click menu entry the form builds does.
+    ''' </summary>
+    <Runtime.CompilerServices.Extension>
+    Public Sub CallHandler(form As Form, name As String)
+        form.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {form, EventArgs.Empty})
+    End Sub
+End Module

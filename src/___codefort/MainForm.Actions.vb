@@ -244,7 +244,7 @@ Namespace ___codefort
 
         Private Sub buttonLastOpenWith_Click(ByVal sender As Object, ByVal e As EventArgs)
             For Each result As ResultInfo In SelectedResults()
-                StartProgram(New ProcessStartInfo("rundll32.exe", "shell32.dll,OpenAs_RunDLL " & result.Path))
+                StartProgram(New ProcessStartInfo("rundll32.exe", "shell32.dll,OpenAs_RunDLL """ & result.Path & """"))
             Next
         End Sub
 
