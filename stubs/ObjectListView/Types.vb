@@ -88,6 +88,11 @@ Namespace BrightIdeasSoftware
             Return Nothing
         End Function
 
+        ''' <summary>The text the column shows for the model.</summary>
+        Public Function GetStringValue(rowObject As Object) As String
+            Return GetText(rowObject)
+        End Function
+
         Friend Function GetText(rowObject As Object) As String
             Dim value = GetValue(rowObject)
             If AspectToStringConverter IsNot Nothing Then Return If(AspectToStringConverter(value), "")
