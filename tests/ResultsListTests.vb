@@ -128,6 +128,13 @@ Public Class ResultsListTests
     End Sub
 
     <Fact>
+    Public Sub DraggingRowsOutGivesTheirFiles()
+        _form.olvSearchResults.SelectObjects({Model("big.bin"), Model("b.log")})
+        Dim data As DataObject = CType(_form.olvSearchResults.DragSource.StartDrag(_form.olvSearchResults, MouseButtons.Left, Nothing), DataObject)
+        Assert.Equal({Model("big.bin").Path, Model("b.log").Path}, data.GetFileDropList().Cast(Of String)().ToArray())
+    End Sub
+
+    <Fact>
     Public Sub ThePanelsFoldAndUnfold()
         Dim top As Integer = _form.groupboxResults.Top
         _form.olvColumnHeaderDate.PerformClick()

@@ -18,6 +18,7 @@ Public Class StartTests
         first.SearchAdvancedTabControl.SelectedIndex = 1
         first.Configuration.listLastPatterns.Add("*.log")
         first.Configuration.listLastSearchDirs.Add("/tmp|/var")
+        first.columnPath.Width = 123
         first.Close()
         Assert.True(File.Exists(CSearcher.SettingsStore.SettingsFile))
 
@@ -31,6 +32,7 @@ Public Class StartTests
         Assert.Equal(1, second.SearchAdvancedTabControl.SelectedIndex)
         Assert.Equal("*.log", second.SearchPatternComboBox.Text)
         Assert.Equal(New Object() {"/tmp|/var"}, second.tbLastSearchDirs.Items.Cast(Of Object)().ToArray())
+        Assert.Equal(123, second.columnPath.Width)
         second.Close()
     End Sub
 

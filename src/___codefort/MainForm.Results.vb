@@ -162,10 +162,6 @@ Namespace ___codefort
 
         Private Sub OnChartsClick(ByVal sender As Object, ByVal e As EventArgs)
             Dim results As List(Of ResultInfo) = GetResultsCopy()
-            If results.Count = 0 Then
-                MessageBox.Show("There are no results to chart.", "Charts", MessageBoxButtons.OK, MessageBoxIcon.Information)
-                Return
-            End If
             ' Mono's chart library leaves most of its members unimplemented (the form's designer
             ' already fails in Chart.BeginInit), so a failure is told instead of ending the program.
             Try
