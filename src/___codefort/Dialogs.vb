@@ -90,7 +90,7 @@ Namespace ___codefort
     				_testStringRichTextBox.SelectionBackColor = _highlightColors(_colorIndex)
     				_testStringRichTextBox.SelectionLength = 0
     				Dim resultStart As Integer = _resultsRichTextBox.SelectionStart
-    				Dim line As String = String.Concat(match.Value, " found at positions ", groups(0).Index, Environment.NewLine)
+    				Dim line As String = String.Concat(match.Value, " found at positions ", groups(0).Index.ToString(), Environment.NewLine)
     				_resultsRichTextBox.AppendText(line)
     				_resultsRichTextBox.Select(resultStart, line.Length - 1)
     				_resultsRichTextBox.SelectionBackColor = _highlightColors(_colorIndex)
