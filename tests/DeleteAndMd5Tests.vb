@@ -19,10 +19,6 @@ Public Class DeleteAndMd5Tests
         TestSupport.Search(_form, "*.txt", _tree)
     End Sub
 
-    Private Sub SelectNames(ParamArray names As String())
-        _form.olvSearchResults.SelectObjects(SearchWorker.Results.Where(Function(r) names.Contains(r.Name)).ToList())
-    End Sub
-
     ''' <summary>
     ''' Answers the delete confirmation: permanent or recycle bin, skip errors, OK or Cancel.
     ''' </summary>
@@ -44,20 +40,20 @@ Public Class DeleteAndMd5Tests
     <Fact>
     Public Sub DeleteSendsToTheTrashOrDeletesForGoodAndTheListDropsThem()
         AnswerDelete(permanent:=False)
-        SelectNames("abc.txt")
+        TestSupport.SelectNames(_form, "abc.txt")
         _form.deleteMenuItem.PerformClick()
         Assert.False(File.Exists(Path.Combine(_tree, "abc.txt")))
         Assert.Equal("abc", File.ReadAllText(Path.Combine(_support.Root, "data", "Trash", "files", "abc.txt")))
 
         AnswerDelete(permanent:=True)
-        SelectNames("same.txt", "other.txt")
+        TestSupport.SelectNames(_form, "same.txt", "other.txt")
         _form.deleteMenuItem.PerformClick()
         Assert.False(File.Exists(Path.Combine(_tree, "same.txt")) OrElse File.Exists(Path.Combine(_tree, "other.txt")))
         Assert.False(Directory.Exists(Path.Combine(_support.Root, "data", "Trash", "files", "same.txt")))
         Assert.Equal({"empty.txt"}, TestSupport.ShownNames(_form))
 
         AnswerDelete(permanent:=True, cancel:=True)
-        SelectNames("empty.txt")
+        TestSupport.SelectNames(_form, "empty.txt")
         _form.deleteMenuItem.PerformClick()
         Assert.True(File.Exists(Path.Combine(_tree, "empty.txt")))
     End Sub
@@ -68,14 +64,14 @@ Public Class DeleteAndMd5Tests
         File.Delete(Path.Combine(_tree, "other.txt"))
         Directory.CreateDirectory(Path.Combine(_tree, "other.txt"))
         AnswerDelete(permanent:=True)
-        SelectNames("other.txt", "empty.txt")
+        TestSupport.SelectNames(_form, "other.txt", "empty.txt")
         _form.deleteMenuItem.PerformClick()
         Assert.Contains(_support.Messages, Function(m) m.Contains("Could not delete") AndAlso m.Contains("Retry?"))
         Assert.Equal({"abc.txt", "other.txt", "same.txt"}, TestSupport.ShownNames(_form))
 
         _support.Messages.Clear()
         AnswerDelete(permanent:=True, skipErrors:=True)
-        SelectNames("other.txt", "same.txt")
+        TestSupport.SelectNames(_form, "other.txt", "same.txt")
         _form.deleteMenuItem.PerformClick()
         Assert.Empty(_support.Messages)
         Assert.Equal({"abc.txt", "other.txt"}, TestSupport.ShownNames(_form))
@@ -83,15 +79,15 @@ Public Class DeleteAndMd5Tests
 
     <Fact>
     Public Sub Md5IsCalculatedAndSeveralFilesAreCompared()
-        SelectNames("abc.txt")
+        TestSupport.SelectNames(_form, "abc.txt")
         _form.md5MenuItem.PerformClick()
         Assert.Equal("900150983CD24FB0D6963F7D28E17F72", SearchWorker.Results.First(Function(r) r.Name = "abc.txt").MD5)
         Assert.Equal("900150983CD24FB0D6963F7D28E17F72", _form.olvSearchResults.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "abc.txt").SubItems(_form.columnMD5.Index).Text)
 
-        SelectNames("abc.txt", "same.txt")
+        TestSupport.SelectNames(_form, "abc.txt", "same.txt")
         _form.md5MenuItem.PerformClick()
         Assert.Contains(_support.Messages, Function(m) m = "All 2 files have the same MD5.")
-        SelectNames("abc.txt", "other.txt")
+        TestSupport.SelectNames(_form, "abc.txt", "other.txt")
         _form.md5MenuItem.PerformClick()
         Assert.Contains(_support.Messages, Function(m) m.StartsWith("The files are different"))
     End Sub

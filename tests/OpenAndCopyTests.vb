@@ -24,10 +24,6 @@ Public Class OpenAndCopyTests
         TestSupport.Search(_form, "*", _tree)
     End Sub
 
-    Private Sub SelectNames(ParamArray names As String())
-        _form.olvSearchResults.SelectObjects(SearchWorker.Results.Where(Function(r) names.Contains(r.Name)).ToList())
-    End Sub
-
     ''' <summary>
     ''' A result's path joins folder and name with the Barra resource, a backslash.
     ''' </summary>
@@ -51,11 +47,11 @@ Public Class OpenAndCopyTests
         Dim key As RegistryKey = Registry.CurrentUser.CreateSubKey(AppPathsRegistry.AppPathsKeyPath & "\notepad++.exe")
         key.SetValue("", Path.Combine(Stubs, "bin", "notepad++.exe"))
         Try
-            SelectNames("a.txt")
+            TestSupport.SelectNames(_form, "a.txt")
             _form.openFolderMenuItem.PerformClick()
             _form.openWithMenuItem.PerformClick()
             _form.CallHandler("buttonOpenCmd_Click")
-            SelectNames("a.txt", "b.txt")
+            TestSupport.SelectNames(_form, "a.txt", "b.txt")
             _form.CallHandler("buttonLastOpen_Click")
             _form.CallHandler("buttonLastOpenWithNotepadPlusPlus_Click")
             _form.CallHandler("buttonShowItemInfo")
@@ -73,7 +69,7 @@ Public Class OpenAndCopyTests
 
     <Fact>
     Public Sub CopyEntriesPutTheSelectionOnTheClipboard()
-        SelectNames("a.txt", "b.txt")
+        TestSupport.SelectNames(_form, "a.txt", "b.txt")
         SearchWorker.Results.First(Function(r) r.Name = "b.txt").MD5 = "ABC"
         _form.copyNameMenuItem.PerformClick()
         Assert.Equal("a.txt" & Environment.NewLine & "b.txt", Clipboard.GetText())
@@ -91,7 +87,7 @@ Public Class OpenAndCopyTests
     Public Sub HexViewerShowsTheBytesAndSearchWithCSearcherTakesTheFolders()
         Assert.StartsWith("00000000  68 65 6C 6C 6F", MainForm.HexDump(Path.Combine(_tree, "a.txt"), 65536))
         Assert.EndsWith(" hello" & Environment.NewLine, MainForm.HexDump(Path.Combine(_tree, "a.txt"), 65536))
-        SelectNames("sub")
+        TestSupport.SelectNames(_form, "sub")
         _form.CallHandler("buttonSeachWithCSearcher_Click")
         Assert.Equal({ResultPath(_tree, "sub")}, _form.FolderBrowserDialog.Items.Cast(Of String)().ToArray())
     End Sub

@@ -77,6 +77,10 @@ Public Class TestSupport
         Assert.True(WaitFor(Function() form.PlayPauseSearchButton.Enabled), "search did not end")
     End Sub
 
+    Public Shared Sub SelectNames(form As MainForm, ParamArray names As String())
+        form.olvSearchResults.SelectObjects(SearchWorker.Results.Where(Function(r) names.Contains(r.Name)).ToList())
+    End Sub
+
     Public Shared Function ShownNames(form As MainForm) As List(Of String)
         Dim names As New List(Of String)
         For i As Integer = 0 To form.olvSearchResults.Items.Count - 1
