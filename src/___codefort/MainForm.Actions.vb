@@ -89,6 +89,11 @@ Namespace ___codefort
         ''' occurs among the files.
         ''' </summary>
         Private Sub CountDuplicates()
+            ' MatchesFilter reads the tables only while a duplicate filter is on, so the UI timer's
+            ' refreshes during a search do not count them for nothing.
+            If Not _duplicateNameCheck.Checked AndAlso Not _duplicateHashCheck.Checked Then
+                Return
+            End If
             _nameSizeCounts = New Hashtable()
             _md5Counts = New Hashtable()
             For Each result As ResultInfo In GetResultsCopy()
