@@ -95,9 +95,9 @@ Partial Public NotInheritable Class MainForm
         Dim value As Object
         Try
             result = CType(rowObject, ResultInfo)
-            ' Shifts the stored time by the hour part of the local offset at that date, e.g.
-            ' +05:30 adds 5 hours. A failed cast gives an empty cell.
-            value = result.DateModified.AddHours(CDbl(TimeZoneInfo.Local.GetUtcOffset(result.DateModified).Hours))
+            ' Shifts the stored time by the local offset at that date, e.g. +05:30 adds 5 hours
+            ' and 30 minutes. A failed cast gives an empty cell.
+            value = result.DateModified.Add(TimeZoneInfo.Local.GetUtcOffset(result.DateModified))
         Catch
             Return ""
         End Try
@@ -109,7 +109,7 @@ Partial Public NotInheritable Class MainForm
         Dim value As Object
         Try
             result = CType(rowObject, ResultInfo)
-            value = result.DateAccessed.AddHours(CDbl(TimeZoneInfo.Local.GetUtcOffset(result.DateAccessed).Hours))
+            value = result.DateAccessed.Add(TimeZoneInfo.Local.GetUtcOffset(result.DateAccessed))
         Catch
             Return ""
         End Try
@@ -121,7 +121,7 @@ Partial Public NotInheritable Class MainForm
         Dim value As Object
         Try
             result = CType(rowObject, ResultInfo)
-            value = result.DateCreated.AddHours(CDbl(TimeZoneInfo.Local.GetUtcOffset(result.DateCreated).Hours))
+            value = result.DateCreated.Add(TimeZoneInfo.Local.GetUtcOffset(result.DateCreated))
         Catch
             Return ""
         End Try

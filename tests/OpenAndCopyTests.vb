@@ -55,6 +55,9 @@ Public Class OpenAndCopyTests
             _form.CallHandler("buttonLastOpen_Click")
             _form.CallHandler("buttonLastOpenWithNotepadPlusPlus_Click")
             _form.CallHandler("buttonShowItemInfo")
+            _form.CallHandler("OnOpenClick")
+            TestSupport.SelectNames(_form, "sub")
+            _form.CallHandler("OnOpenClick")
         Finally
             Registry.CurrentUser.DeleteSubKeyTree(AppPathsRegistry.AppPathsKeyPath & "\notepad++.exe")
         End Try
@@ -64,11 +67,17 @@ Public Class OpenAndCopyTests
             "cmd.exe /K cd /d " & _tree,
             "notepad.exe " & a, "notepad.exe " & b,
             "notepad++.exe " & a, "notepad++.exe " & b,
-            "ShellExecuteEx properties " & a, "ShellExecuteEx properties " & b}.OrderBy(Function(l) l).Aggregate(Function(x, y) x & vbLf & y), Recorded(9).Aggregate(Function(x, y) x & vbLf & y))
+            "ShellExecuteEx properties " & a, "ShellExecuteEx properties " & b,
+            "xdg-open " & a, "xdg-open " & b, "xdg-open " & ResultPath(_tree, "sub")}.OrderBy(Function(l) l).Aggregate(Function(x, y) x & vbLf & y), Recorded(12).Aggregate(Function(x, y) x & vbLf & y))
+        Assert.Empty(_support.Messages)
     End Sub
 
     <Fact>
     Public Sub CopyEntriesPutTheSelectionOnTheClipboard()
+        TestSupport.SelectNames(_form, "a.txt")
+        Clipboard.SetText("kept")
+        _form.copyMd5MenuItem.PerformClick()
+        Assert.Equal("kept", Clipboard.GetText())
         TestSupport.SelectNames(_form, "a.txt", "b.txt")
         SearchWorker.Results.First(Function(r) r.Name = "b.txt").MD5 = "ABC"
         _form.copyNameMenuItem.PerformClick()

@@ -117,6 +117,11 @@ Public Class ResultsListTests
         Assert.Contains(_support.Messages, Function(m) m.StartsWith("Error renaming: big.bin"))
         Assert.True(File.Exists(Path.Combine(_tree, "big.bin")))
         Assert.Equal("big.bin", Row("big.bin").Text)
+
+        _support.MakeFile("backups/backup/f.txt")
+        TestSupport.Search(_form, "backup", Path.Combine(_support.Root, "backups"))
+        Rename("backup", "archive")
+        Assert.True(Directory.Exists(Path.Combine(_support.Root, "backups", "archive")))
     End Sub
 
     <Fact>
@@ -131,7 +136,7 @@ Public Class ResultsListTests
     Public Sub DraggingRowsOutGivesTheirFiles()
         _form.olvSearchResults.SelectObjects({Model("big.bin"), Model("b.log")})
         Dim data As DataObject = CType(_form.olvSearchResults.DragSource.StartDrag(_form.olvSearchResults, MouseButtons.Left, Nothing), DataObject)
-        Assert.Equal({Model("big.bin").Path, Model("b.log").Path}, data.GetFileDropList().Cast(Of String)().ToArray())
+        Assert.Equal({Model("big.bin").Path, Model("b.log").Path}, CType(data.GetData(DataFormats.FileDrop), String()))
     End Sub
 
     <Fact>

@@ -30,8 +30,11 @@ Public Class TrayTests
         form.alwaysOnTopCheckBox.Checked = True
         Assert.True(form.TopMost)
 
+        form.WindowState = FormWindowState.Minimized
+        TestSupport.WaitFor(Function() Not form.Visible, 5)
         form.notiftry.ContextMenuStrip.Items(1).PerformClick()
         Assert.True(form.IsDisposed OrElse Not form.Visible)
+        Assert.False(form.notiftry.Visible)
         Assert.True(File.Exists(CSearcher.SettingsStore.SettingsFile))
     End Sub
 
@@ -46,9 +49,12 @@ Public Class TrayTests
         CSearcher.SettingsStore.SaveSettings(config)
         Dim form As New MainForm()
         form.Show()
+        Dim shownHandle As IntPtr = form.Handle
         form.WindowState = FormWindowState.Minimized
         TestSupport.WaitFor(Function() Not form.Visible, 5)
         Assert.False(form.Visible)
+        Assert.NotEqual(shownHandle, form.Handle)
+        Assert.Equal("RegisterHotKey 0x" & form.Handle.ToString("x") & " ", File.ReadAllLines(Path.Combine(_support.Root, "stubs.log")).Last())
         Dim hotkey As Message = Message.Create(form.Handle, &H312, IntPtr.Zero, New IntPtr(&H460006))
         GetType(Form).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(form, {hotkey})
         Assert.True(form.Visible)

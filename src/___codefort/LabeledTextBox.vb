@@ -8,6 +8,7 @@ Partial Public NotInheritable Class LabeledTextBox
     Public Sub New(label_text As [String], Tooltiptext As [String])
 
         AutoSize = True
+        AutoSizeMode = AutoSizeMode.GrowAndShrink
         BackColor = Color.Transparent
         TitleLabel = New Label()
         TitleLabel.Text = label_text

@@ -380,10 +380,10 @@ Namespace ___codefort
             Try
               If (item.isfile) Then
                 Dim fi As New IO.FileInfo(item.Path)
-                IO.File.Move(fi.FullName, fi.FullName.Replace(TryCast(e.Value, String), TryCast(e.NewValue, String)))
+                IO.File.Move(fi.FullName, fi.FullName.Remove(fi.FullName.LastIndexOf(TryCast(e.Value, String))) & TryCast(e.NewValue, String))
               Else
                 Dim di As New IO.DirectoryInfo(item.Path)
-                IO.Directory.Move(di.FullName, di.FullName.Replace(TryCast(e.Value, String), TryCast(e.NewValue, String)))
+                IO.Directory.Move(di.FullName, di.FullName.Remove(di.FullName.LastIndexOf(TryCast(e.Value, String))) & TryCast(e.NewValue, String))
               End If
             Catch exc As Exception
               MessageBox.Show("Error renaming: " & e.Value & vbLf & exc.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -5,6 +5,8 @@ Namespace ___codefort
     Partial Public NotInheritable Class MainForm
 
         Private Const WM_HOTKEY As Integer = &H312
+        ''' <summary>The number of results the UI timer last put in the list.</summary>
+        Private _refreshedCount As Integer = -1
 
         Public Sub New()
             InitializeComponent()
@@ -18,6 +20,8 @@ Namespace ___codefort
             End If
             SetupTrayIcon()
             RegisterSearchHotkey()
+            ' Hotkeys belong to a window handle; ShowInTaskbar recreates it at each trip to the tray.
+            AddHandler HandleCreated, Sub() RegisterSearchHotkey()
         End Sub
 
         ''' <summary>
@@ -107,11 +111,20 @@ Namespace ___codefort
             Next
         End Sub
 
+        ''' <summary>
+        ''' Rebuilding many rows can outlast the interval, so the timer waits for each tick to end,
+        ''' and the list is rebuilt only when the number of results has changed.
+        ''' </summary>
         Private Sub OnUITimerTick(ByVal sender As Object, ByVal e As EventArgs)
-            RefreshResults(Me, Nothing)
+            UITimer.Stop()
+            If _results.Count <> _refreshedCount Then
+                _refreshedCount = _results.Count
+                RefreshResults(Me, Nothing)
+            End If
             Dim etime As TimeSpan = Stopped.Elapsed
             Dim folder As String = If(SearchWorker.CurrentSession Is Nothing, "", SearchWorker.CurrentSession.Text)
             pbProgressBar.Text = String.Format("{0} {1:00}:{2:00}:{3:00} {4}", If(SearchWorker.Paused, "Paused", "Searching..."), etime.Hours, etime.Minutes, etime.Seconds, folder)
+            If Not PlayPauseSearchButton.Enabled Then UITimer.Start()
         End Sub
 
         Private Sub OnPauseSearchClick(ByVal sender As Object, ByVal e As EventArgs)
@@ -366,7 +379,9 @@ Namespace ___codefort
             End If
             Dim text(lines.Count - 1) As String
             lines.CopyTo(text, 0)
-            Clipboard.SetText(String.Join(Environment.NewLine, text.Select(Function(t) If(t, ""))))
+            Dim joined As String = String.Join(Environment.NewLine, text.Select(Function(t) If(t, "")))
+            ' SetText refuses an empty text, so nothing is copied then.
+            If joined <> "" Then Clipboard.SetText(joined)
         End Sub
 
         Private Sub buttonCopyName_Click(ByVal sender As Object, ByVal e As EventArgs)

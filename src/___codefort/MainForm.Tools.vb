@@ -44,7 +44,7 @@ Namespace ___codefort
                 dlg.TopMost = alwaysOnTopCheckBox.Checked
                 If dlg.ShowDialog(Me) = DialogResult.Yes Then
                     Try
-                        Process.Start(DownloadSite)
+                        Process.Start(ShellOpenInfo(DownloadSite))
                     Catch ex As Exception
                         MessageBox.Show("Error opening " & DownloadSite & ": " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     End Try

@@ -73,6 +73,8 @@ Namespace ___codefort
             ' The flag goes up before the worker is stopped, so NotifySearchProgress stops calling
             ' Invoke on a form that is closing.
             ClosingPleaseWait = True
+            ' The tray icon is hidden before the form goes, so none is left behind at shutdown.
+            notiftry.Visible = False
 
             ' Unregister all hotkeys
             NativeMethods.UnregisterHotKey(Handle, 0)
@@ -708,11 +710,9 @@ Namespace ___codefort
                     ' Folders are opened directly by the shell. Files go through ShellExecute so
                     ' the associated program opens them.
                     If Not r1.isfile Then
-                        Process.Start(fileToOpen)
+                        Process.Start(ShellOpenInfo(fileToOpen))
                     Else
-                        Dim stinfo As New ProcessStartInfo
-                        stinfo.FileName = fileToOpen
-                        stinfo.UseShellExecute = True
+                        Dim stinfo As ProcessStartInfo = ShellOpenInfo(fileToOpen)
                         Dim stprocess As New Process
                         Try
                             stprocess.StartInfo = stinfo
@@ -741,6 +741,15 @@ Namespace ___codefort
 
         End Sub
 
+
+        ''' <summary>
+        ''' How the shell opens a path or URL. Off Windows, Mono's shell start fails before it
+        ''' reaches xdg-open, so xdg-open itself is started there.
+        ''' </summary>
+        Private Shared Function ShellOpenInfo(ByVal target As String) As ProcessStartInfo
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then Return New ProcessStartInfo(target) With {.UseShellExecute = True}
+            Return New ProcessStartInfo("xdg-open", """" & target & """") With {.UseShellExecute = False}
+        End Function
 
         Private Sub OnCopyFilesClick(ByVal sender As Object, ByVal e As EventArgs)
             Dim dataObj As Collections.Specialized.StringCollection = GetSelectedPaths()

@@ -97,7 +97,7 @@ Namespace ___codefort
         Implements IDragSource
 
         Public Function StartDrag(ByVal olv As ObjectListView, ByVal button As MouseButtons, ByVal item As OLVListItem) As Object Implements IDragSource.StartDrag
-            Dim paths As New Specialized.StringCollection()
+            Dim paths As New List(Of String)()
             For Each result As CSearcher.ResultInfo In olv.SelectedObjects
                 paths.Add(result.Path)
             Next
@@ -105,7 +105,9 @@ Namespace ___codefort
                 Return Nothing
             End If
             Dim data As New DataObject()
-            data.SetFileDropList(paths)
+            ' A String() under FileDrop, as SetFileDropList stores it on .NET; Mono's stores the
+            ' StringCollection itself, which drop targets cannot read.
+            data.SetData(DataFormats.FileDrop, paths.ToArray())
             Return data
         End Function
     End Class

@@ -104,6 +104,7 @@ Namespace BrightIdeasSoftware
                 Return _useFiltering
             End Get
             Set(value As Boolean)
+                If value = _useFiltering Then Return
                 _useFiltering = value
                 BuildRows()
             End Set
@@ -152,12 +153,22 @@ Namespace BrightIdeasSoftware
             End If
             BeginUpdate()
             Try
-                Items.Clear()
-                Items.AddRange(shown.Select(Function(m) MakeItem(m.Item1)).ToArray())
+                ' Rows that already show the leading models in order are refreshed and kept, and
+                ' only the rest is added: Mono's ListView checks each added row against every row.
+                Dim rows = Items.OfType(Of OLVListItem)().ToList()
+                If rows.Count <= shown.Count AndAlso Enumerable.Range(0, rows.Count).All(Function(i) rows(i).RowObject Is shown(i).Item1) Then
+                    rows.ForEach(AddressOf FillItem)
+                Else
+                    Items.Clear()
+                    rows.Clear()
+                End If
+                If shown.Count > rows.Count Then Items.AddRange(shown.Skip(rows.Count).Select(Function(m) MakeItem(m.Item1)).ToArray())
             Finally
                 EndUpdate()
             End Try
             SelectObjects(keep)
+            ' Selected rows whose models are gone leave the selection: that is a change too.
+            If SelectedRows().Count <> keep.Count Then OnSelectedIndexChanged(EventArgs.Empty)
             ResizeFreeSpaceFillingColumns()
         End Sub
 
@@ -173,9 +184,9 @@ Namespace BrightIdeasSoftware
                 Dim col = If(i < Columns.Count, TryCast(Columns(i), OLVColumn), Nothing)
                 Dim text = If(col Is Nothing, "", col.GetText(item.RowObject))
                 If i = 0 Then
-                    item.Text = text
+                    If item.Text <> text Then item.Text = text
                 ElseIf i < item.SubItems.Count Then
-                    item.SubItems(i).Text = text
+                    If item.SubItems(i).Text <> text Then item.SubItems(i).Text = text
                 Else
                     item.SubItems.Add(text)
                 End If

@@ -52,13 +52,29 @@ static int win_error(int e)
     }
 }
 
+/* Appends one line to the stand-in record file. */
+static void record(const char *prog, const char *a, const char *b)
+{
+    const char *log = getenv("CSEARCHER_STUB_LOG");
+    FILE *f = fopen(log && *log ? log : "/tmp/csearcher-stubs.log", "a");
+    if (!f) return;
+    fprintf(f, "%s %s %s\n", prog, a ? a : "", b ? b : "");
+    fclose(f);
+}
+
 /* ---- user32 ---- */
 int SendMessage(void *hwnd, unsigned msg, unsigned wParam, unsigned lParam) { return 0; }
 int SetWindowPos(void *h, void *after, int x, int y, int cx, int cy, int flags) { return 0; }
 int SetForegroundWindow(void *h) { return 0; }
 int DestroyIcon(void *icon) { return 0; }
-/* No global hotkeys on this machine. */
-int RegisterHotKey(void *hwnd, int id, int mods, int vk) { return 0; }
+/* No global hotkeys on this machine: the request is recorded and refused. */
+int RegisterHotKey(void *hwnd, int id, int mods, int vk)
+{
+    char h[32];
+    snprintf(h, sizeof h, "%p", hwnd);
+    record("RegisterHotKey", h, NULL);
+    return 0;
+}
 int UnregisterHotKey(void *hwnd, int id) { return 0; }
 
 /* ---- Netapi32: no network browsing here ---- */
@@ -87,16 +103,6 @@ int PathFileExists(const char *path)
 void *SHGetFileInfo(const char *path, unsigned attrs, void *psfi, unsigned cb, unsigned flags)
 {
     return NULL;
-}
-
-/* Appends one line to the stand-in record file. */
-static void record(const char *prog, const char *a, const char *b)
-{
-    const char *log = getenv("CSEARCHER_STUB_LOG");
-    FILE *f = fopen(log && *log ? log : "/tmp/csearcher-stubs.log", "a");
-    if (!f) return;
-    fprintf(f, "%s %s %s\n", prog, a ? a : "", b ? b : "");
-    fclose(f);
 }
 
 /* SHELLEXECUTEINFO as Mono marshals the program's structure (sequential, CharSet.Auto). */
