@@ -125,6 +125,25 @@ Public Class ResultsFileTests
         Assert.Equal("f300", aggregator.ho()(0).Name)
     End Sub
 
+    <Fact>
+    Public Sub ChartsTopBarIsTheLargestItemAndAClickOnItShowsItsPath()
+        Dim results As List(Of CSearcher.ResultInfo) = {7000, 9000, 8000}.Select(Function(s) New CSearcher.ResultInfo() With {.Name = "f" & s & ".log", .Folder = "/x", .Ext = ".log", .Size = s}).ToList()
+        Dim form As New ResultsChartsForm() With {.Results = results}
+        form.Show()
+        ' Down the middle of the chart, the first bar met is the top one.
+        Dim chart As Object = form.Controls.Find("chart1", True)(0)
+        Dim x As Integer = chart.Width \ 2
+        Dim y As Integer = Enumerable.Range(0, chart.Height).First(Function(i) chart.HitTest(x, i).PointIndex >= 0)
+        Dim shown As String = Nothing
+        _support.OnDialog = Sub(f)
+                                shown = CType(f, FileInfoForm)._pathTextBox.Text
+                                f.Close()
+                            End Sub
+        GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(chart, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
+        Assert.Equal(results(1).Path, shown)
+        form.Close()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         _support.Dispose()
     End Sub

@@ -162,8 +162,7 @@ Namespace ___codefort
 
         Private Sub OnChartsClick(ByVal sender As Object, ByVal e As EventArgs)
             Dim results As List(Of ResultInfo) = GetResultsCopy()
-            ' Mono's chart library leaves most of its members unimplemented (the form's designer
-            ' already fails in Chart.BeginInit), so a failure is told instead of ending the program.
+            ' A failure while the charts are built is told instead of ending the program.
             Try
                 Using frm As New ResultsChartsForm()
                     frm.Results = results
