@@ -49,7 +49,25 @@ Namespace BrightIdeasSoftware
             FullRowSelect = True
             AddHandler _tipTimer.Tick, AddressOf OnTipTimerTick
             AddHandler _editTimer.Tick, AddressOf OnEditTimerTick
+            ' Mono's ListView checks each added row against all its rows, so filling it grows with
+            ' the square of the rows; its private row list is swapped for one that asks the row.
+            Dim rows = GetType(ListView.ListViewItemCollection).GetField("list", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            If rows IsNot Nothing AndAlso TypeOf rows.GetValue(Items) Is ArrayList Then rows.SetValue(Items, New RowList(Me))
         End Sub
+
+        ''' <summary>A row list where a row is held exactly when the row's ListView is its owner.</summary>
+        Private NotInheritable Class RowList
+            Inherits ArrayList
+            Private ReadOnly _owner As ListView
+
+            Public Sub New(owner As ListView)
+                _owner = owner
+            End Sub
+
+            Public Overrides Function Contains(item As Object) As Boolean
+                Return TypeOf item Is ListViewItem AndAlso DirectCast(item, ListViewItem).ListView Is _owner
+            End Function
+        End Class
 
         ' ---- models and columns ----
 
@@ -133,6 +151,7 @@ Namespace BrightIdeasSoftware
             FinishCellEdit(True)
             HideTip()
             Dim keep = SelectedObjects
+            Dim rowCount = Items.Count
             ' Each shown model with its place in the model list and its sort values (read once).
             Dim second = If(SecondarySortColumn Is _sortColumn, Nothing, SecondarySortColumn)
             Dim sorting = _sortColumn IsNot Nothing AndAlso _sortOrder <> SortOrder.None
@@ -153,22 +172,15 @@ Namespace BrightIdeasSoftware
             End If
             BeginUpdate()
             Try
-                ' Rows that already show the leading models in order are refreshed and kept, and
-                ' only the rest is added: Mono's ListView checks each added row against every row.
-                Dim rows = Items.OfType(Of OLVListItem)().ToList()
-                If rows.Count <= shown.Count AndAlso Enumerable.Range(0, rows.Count).All(Function(i) rows(i).RowObject Is shown(i).Item1) Then
-                    rows.ForEach(AddressOf FillItem)
-                Else
-                    Items.Clear()
-                    rows.Clear()
-                End If
-                If shown.Count > rows.Count Then Items.AddRange(shown.Skip(rows.Count).Select(Function(m) MakeItem(m.Item1)).ToArray())
+                Items.Clear()
+                Items.AddRange(shown.Select(Function(m) MakeItem(m.Item1)).ToArray())
             Finally
                 EndUpdate()
             End Try
             SelectObjects(keep)
-            ' Selected rows whose models are gone leave the selection: that is a change too.
-            If SelectedRows().Count <> keep.Count Then OnSelectedIndexChanged(EventArgs.Empty)
+            ' Selected rows that went away, or a new number of rows, change what a selection is
+            ' counted against: listeners of the selection are told.
+            If SelectedRows().Count <> keep.Count OrElse Items.Count <> rowCount Then OnSelectedIndexChanged(EventArgs.Empty)
             ResizeFreeSpaceFillingColumns()
         End Sub
 
@@ -184,9 +196,9 @@ Namespace BrightIdeasSoftware
                 Dim col = If(i < Columns.Count, TryCast(Columns(i), OLVColumn), Nothing)
                 Dim text = If(col Is Nothing, "", col.GetText(item.RowObject))
                 If i = 0 Then
-                    If item.Text <> text Then item.Text = text
+                    item.Text = text
                 ElseIf i < item.SubItems.Count Then
-                    If item.SubItems(i).Text <> text Then item.SubItems(i).Text = text
+                    item.SubItems(i).Text = text
                 Else
                     item.SubItems.Add(text)
                 End If
