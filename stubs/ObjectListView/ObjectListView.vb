@@ -52,7 +52,7 @@ Namespace BrightIdeasSoftware
             ' Mono's ListView checks each added row against all its rows, so filling it grows with
             ' the square of the rows; its private row list is swapped for one that asks the row.
             Dim rows = GetType(ListView.ListViewItemCollection).GetField("list", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-            If rows IsNot Nothing AndAlso TypeOf rows.GetValue(Items) Is ArrayList Then rows.SetValue(Items, New RowList(Me))
+            If rows IsNot Nothing Then rows.SetValue(Items, New RowList(Me))
         End Sub
 
         ''' <summary>A row list where a row is held exactly when the row's ListView is its owner.</summary>
