@@ -21,8 +21,8 @@ Friend NotInheritable Class NativeMethods
     Public Const ScrollPageLeftAlt As Integer = 2
     Public Const ScrollPageRight As Integer = 3
     Public Const ScrollPageRightAlt As Integer = 3
-    Public Const ScrollThumbTrack As Integer = 6
-    Public Const ScrollThumbTrackAlt As Integer = 6
+    Public Const ScrollThumbTrack As Integer = 5
+    Public Const ScrollThumbTrackAlt As Integer = 5
     Public Const ScrollEnd As Integer = 7
     Public Const ScrollEndAlt As Integer = 7
     Public Const ScrollEndMarker As Integer = 8

@@ -8,7 +8,7 @@ Imports Microsoft.Win32
 Public Class OpenAndCopyTests
     Implements IDisposable
 
-    Private Shared ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs"))
+    Private Shared ReadOnly Stubs As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(OpenAndCopyTests).Assembly.Location), "..", "..", "..", "..", "stubs"))
     Private ReadOnly _support As New TestSupport()
     Private ReadOnly _form As New MainForm()
     Private ReadOnly _tree As String

@@ -142,6 +142,12 @@ Public Class ResultsFileTests
         GetType(Control).GetMethod("OnMouseDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(chart, {New MouseEventArgs(MouseButtons.Left, 1, x, y, 0)})
         Assert.Equal(results(1).Path, shown)
         form.Close()
+
+        ' A folder (size -1) and an empty file: no size to chart, and nothing added to the total.
+        form = New ResultsChartsForm() With {.Results = {-1L, 0L}.Select(Function(s) New CSearcher.ResultInfo() With {.Name = "e" & s, .Folder = "/x", .Ext = "", .Size = s}).ToList()}
+        form.Show()
+        Assert.Equal("Total Size: 0 bytes", form.Controls.Find("label_TotalSize", True)(0).Text)
+        form.Close()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

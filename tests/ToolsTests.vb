@@ -50,7 +50,8 @@ Public Class ToolsTests
     ''' <summary>
     ''' A one-request HTTP proxy standing in for the update server.
     ''' </summary>
-    Private Sub ServeOnce(ByVal server As Sockets.TcpListener)
+    Private Sub ServeOnce(ByVal server As Sockets.TcpListener, ByVal body As String)
+        _request = ""
         Using client As Sockets.TcpClient = server.AcceptTcpClient(), stream As Sockets.NetworkStream = client.GetStream()
             Dim buffer(4095) As Byte
             Dim count As Integer = 1
@@ -58,7 +59,7 @@ Public Class ToolsTests
                 count = stream.Read(buffer, 0, buffer.Length)
                 _request &= Text.Encoding.ASCII.GetString(buffer, 0, count)
             End While
-            Dim reply As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Connection: close" & vbCrLf & "Content-Length: 19" & vbCrLf & vbCrLf & "9.8.7" & vbLf & "Faster search")
+            Dim reply As Byte() = Text.Encoding.ASCII.GetBytes("HTTP/1.0 200 OK" & vbCrLf & "Connection: close" & vbCrLf & "Content-Length: " & body.Length & vbCrLf & vbCrLf & body)
             stream.Write(reply, 0, reply.Length)
         End Using
     End Sub
@@ -67,15 +68,15 @@ Public Class ToolsTests
     Public Sub CheckForUpdatesShowsTheServedVersionYesOpensTheSiteAndNoServerIsReported()
         Dim server As New Sockets.TcpListener(IPAddress.Loopback, 0)
         server.Start()
-        Dim serving As New Threading.Thread(Sub() ServeOnce(server)) With {.IsBackground = True}
+        Dim serving As New Threading.Thread(Sub() ServeOnce(server, "9.8.7" & vbLf & "Faster search")) With {.IsBackground = True}
         serving.Start()
         Dim oldProxy As IWebProxy = WebRequest.DefaultWebProxy
         WebRequest.DefaultWebProxy = New WebProxy("127.0.0.1", CType(server.LocalEndpoint, IPEndPoint).Port)
         Try
             Dim shown As String = ""
             _support.OnDialog = Sub(d)
-                                    shown = String.Join(" ", d.Controls.Cast(Of Control)().Select(Function(c) c.Text))
-                                    ClickButton(d, "Yes")
+                                    shown = String.Join(" ", d.Controls.Cast(Of Control)().Where(Function(c) c.Visible).Select(Function(c) c.Text))
+                                    ClickButton(d, If(shown.Contains("Yes"), "Yes", "No"))
                                 End Sub
             _form.updatesMenuItem.PerformClick()
             Assert.StartsWith("GET http://updates.example/Repository/csearcher/lastversion.txt", _request)
@@ -86,6 +87,14 @@ Public Class ToolsTests
             Dim log As String = Path.Combine(_support.Root, "stubs.log")
             Assert.True(TestSupport.WaitFor(Function() _support.Messages.Any(Function(m) m.StartsWith("Error opening " & site)) OrElse
                                                  (File.Exists(log) AndAlso File.ReadAllText(log).Contains(site))))
+
+            ' The installed version itself is not offered as newer, and there is no Yes.
+            Dim installed As String = GetType(UpdateDialog).Assembly.GetName().Version.ToString()
+            serving = New Threading.Thread(Sub() ServeOnce(server, installed & vbLf & "Old notes")) With {.IsBackground = True}
+            serving.Start()
+            _form.updatesMenuItem.PerformClick()
+            Assert.Contains("up to date, version: " & installed, shown)
+            Assert.DoesNotContain("Yes", shown)
 
             ' Without a server the dialog warns while it loads, so "No" is pressed until it closes.
             server.Stop()

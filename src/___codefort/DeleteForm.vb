@@ -164,7 +164,7 @@ Namespace ___codefort
             Me.label_Timeelapsed.Text = "Time elapsed: " & String.Format("{0:D2}:{1:D2}:{2:D2}", Stopwatch.Elapsed.Hours, Stopwatch.Elapsed.Minutes, Stopwatch.Elapsed.Seconds)
             If _objectsDeleted > 0 Then
                 ' For example, 200 items with 50 done after 30 s gives 120 s total and 90 s left.
-                Dim val As Integer = statusProgressBarHN1.Maximum * Convert.ToInt32(Stopwatch.Elapsed.TotalSeconds) \ _objectsDeleted
+                Dim val As Long = CLng(statusProgressBarHN1.Maximum) * Convert.ToInt32(Stopwatch.Elapsed.TotalSeconds) \ _objectsDeleted
                 Dim remaining As New TimeSpan(0, 0, val - Convert.ToInt32(Stopwatch.Elapsed.TotalSeconds))
                 Me.label_Timeremaining.Text = "Time remaining: " & String.Format("{0:D2}:{1:D2}:{2:D2}", remaining.Hours, remaining.Minutes, remaining.Seconds)
             End If

@@ -55,7 +55,7 @@ Namespace ___codefort
                 fi = Results(I)
 
                 ' Entries with a size of 0 or less add no bar. If every entry is like that, the
-                ' dictionary stays empty and Values.Max throws.
+                ' dictionary stays empty and the chart has no bars.
                 If fi.Size > 0 Then
                     ' Lowercasing puts ".JPG" and ".jpg" in the same bucket.
                     Dim dictExt As String = fi.Ext.ToLower
@@ -72,8 +72,8 @@ Namespace ___codefort
                 Dim val As Long = _extensionTotals(""), k1 As String = ""
                 _extensionTotals.Remove(k1) : _extensionTotals.Add("<no extension>", val)
             End If
-            Dim max As Long = _extensionTotals.Values.Max
-            largestExt = _extensionTotals.Aggregate(Function(l, r) If(l.Value > r.Value, l, r)).Key
+            Dim max As Long = _extensionTotals.Values.DefaultIfEmpty().Max
+            largestExt = _extensionTotals.Aggregate(New KeyValuePair(Of String, Long)("", 0), Function(l, r) If(l.Value > r.Value, l, r)).Key
 
             ' Each check overrides the one before it, so the order must stay largest to smallest.
             ' For example, a max of 5368709120 bytes is under 1024^4 but not under 1024^3, so it
@@ -260,7 +260,8 @@ Namespace ___codefort
             For i As Integer = 0 To Results.Count - 1
                 _aggregator.gx(Results(i))
 
-                _totalSize += Results(i).Size
+                ' Folders hold -1 as their size, which adds nothing to the total.
+                _totalSize += Math.Max(Results(i).Size, 0)
                 If Results(i).isfile = False Then _folderCount += 1
                 ' 260 is the Windows MAX_PATH length.
                 If Results(i).Name.Length >= 260 Then _longPathCount += 1

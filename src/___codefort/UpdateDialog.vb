@@ -41,6 +41,12 @@ Public NotInheritable Class UpdateDialog
                 For i As Integer = 1 To lines.Length - 1
                     Me.Changes.Text += "-> " + lines(i) + Environment.NewLine
                 Next
+                ' A version that is not newer than this one offers no download.
+                If New Version(lines(0)) <= New Version(curversion(1)) Then
+                    Me.label2.Text = "CSearcher is up to date, version: " & curversion(1)
+                    Me.label1.Visible = False
+                    Me.button_OK.Visible = False
+                End If
                 Me.button_OK.Select()
                 Me.button_OK.Focus()
             Catch
