@@ -114,7 +114,7 @@ Namespace ___codefort
                             If SilentMode = False Then
                                 ' The prompt runs on the worker thread, so only this loop waits
                                 ' while it is open. StopRequested is not checked until the answer.
-                                Dim dr As DialogResult = MessageBox.Show("Error:" & ee.Message & Environment.NewLine & Environment.NewLine & "Retry?", "Error deleting", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button3)
+                                Dim dr As DialogResult = MessageBox.Show("Error:" & ee.Message & Environment.NewLine & Environment.NewLine & "Retry?", "Error deleting", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                                 If dr = Windows.Forms.DialogResult.Yes Then
                                     success = True
                                 End If

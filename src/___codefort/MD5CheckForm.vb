@@ -187,7 +187,7 @@ Namespace ___codefort
                 Me.label_Timeelapsed.Text = "Time elapsed:   " & String.Format("{0:D2}:{1:D2}:{2:D2}", Stopwatch.Elapsed.Hours, Stopwatch.Elapsed.Minutes, Stopwatch.Elapsed.Seconds)
 
                 statusProgressBarHN2.Value = Convert.ToInt32(TotalBytesRead \ 1048576)
-                statusProgressBarHN2.Text = ((statusProgressBarHN2.Value * 100) \ statusProgressBarHN2.Maximum).ToString & "%"
+                If statusProgressBarHN2.Maximum > 0 Then statusProgressBarHN2.Text = ((statusProgressBarHN2.Value * 100) \ statusProgressBarHN2.Maximum).ToString & "%"
 
                 If statusProgressBarHN2.Value > 0 Then
                     ' Total time = Maximum × elapsed ÷ Value. For example, 100 MiB total with 25
@@ -205,10 +205,10 @@ Namespace ___codefort
                 Me.label_CurrentFileSize.Text = "Current file size: " & AppPathsRegistry.AppPathsSection.SizeToText(_fileSize)
 
                 ' The current-file bar also counts whole MiB, so a file under 1 MiB gives a
-                ' Maximum of 0.
+                ' Maximum of 0; its percentage is counted in bytes.
                 statusProgressBarHN1.Maximum = Convert.ToInt32(_currentFileLength \ 1048576)
                 statusProgressBarHN1.Value = Convert.ToInt32(CurrentFileBytesRead \ 1048576)
-                statusProgressBarHN1.Text = ((statusProgressBarHN1.Value * 100) \ statusProgressBarHN1.Maximum).ToString & "%"
+                statusProgressBarHN1.Text = ((CurrentFileBytesRead * 100) \ Math.Max(_currentFileLength, 1)).ToString & "%"
 
             Catch
 

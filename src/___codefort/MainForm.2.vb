@@ -139,8 +139,9 @@ Namespace ___codefort
       Private Sub UnregisterExplorerMenu(ByVal b As Object, ByVal E As EventArgs)
         Dim keyPathMenu As String = "Folder\shell\CSearcherMenuOption"
         Dim keyPath As String = "Folder\shell"
+        Dim DeleteKey As RegistryKey = Nothing
         Try
-          Dim DeleteKey As RegistryKey = Registry.ClassesRoot.OpenSubKey(keyPathMenu, True)
+          DeleteKey = Registry.ClassesRoot.OpenSubKey(keyPathMenu, True)
           If Not DeleteKey Is Nothing Then
             ' The command subkey has to be deleted first, because DeleteSubKey throws when the key
             ' still has child keys. DeleteSubKey also throws ArgumentException when the subkey is
@@ -163,6 +164,11 @@ Namespace ___codefort
           Else
             MessageBox.Show("Error unregistering: " & ex.ToString() & vbLf & vbLf & "You may need to run this program with Administrator Privileges", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             ErrorLogger.WriteEntry(Now, "Can not unregister", ex.Message, "Error", "buttonUnregister_Click")
+          End If
+        Finally
+          ' A key left open by a failed delete is closed here; closing it twice is harmless.
+          If Not DeleteKey Is Nothing Then
+            DeleteKey.Close()
           End If
         End Try
       End Sub
@@ -390,9 +396,10 @@ Namespace ___codefort
               ' Cancelling the edit puts the old name back in the cell when the move fails.
               e.Cancel = True
             End Try
-            ' Errors while reading the new extension are ignored, and Ext keeps its old value.
+            ' Errors while reading the new extension are ignored, and Ext keeps its old value, as it
+            ' does when the rename failed.
             Try
-              item.Ext = AppPathsRegistry.GetExtension(TryCast(e.NewValue, String))
+              If Not e.Cancel Then item.Ext = AppPathsRegistry.GetExtension(TryCast(e.NewValue, String))
             Catch
 
             End Try
@@ -798,6 +805,8 @@ Namespace ___codefort
           AddHandler item.Click, New System.EventHandler(AddressOf buttonShowItemInfo)
           menu.Items.Add(item)
 
+          ' The menu is disposed once its click handlers have run.
+          AddHandler menu.Closed, Sub() BeginInvoke(New MethodInvoker(AddressOf menu.Dispose))
           menu.Show(Control.MousePosition)
 
         End If

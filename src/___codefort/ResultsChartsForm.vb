@@ -38,7 +38,7 @@ Namespace ___codefort
             ' _longPathCount.
             ShowLargestItems(trackBar1.Value)
             ShowExtensionsBySize(trackBar2.Value)
-            ShowExtensionsByQuantity(trackBar2.Value)
+            ShowExtensionsByQuantity(trackBar3.Value)
             textBox_showingTopFiles.Text = "Showing " & trackBar1.Value & " items"
             textBox1.Text = "Showing " & trackBar2.Value & " items"
             textBox2.Text = "Showing " & trackBar3.Value & " items"
@@ -264,7 +264,7 @@ Namespace ___codefort
                 _totalSize += Math.Max(Results(i).Size, 0)
                 If Results(i).isfile = False Then _folderCount += 1
                 ' 260 is the Windows MAX_PATH length.
-                If Results(i).Name.Length >= 260 Then _longPathCount += 1
+                If Results(i).Path.Length >= 260 Then _longPathCount += 1
             Next
 
             ' The unit is picked from the first item in the same list that gets charted below.
@@ -385,6 +385,7 @@ Namespace ___codefort
                 f.StartPosition = FormStartPosition.CenterParent
                 f.TopMost = True
                 f.ShowDialog()
+                f.Dispose()
 
             Catch
                 Dim result2 As HitTestResult = chart1.HitTest(e.X, e.Y)
@@ -397,6 +398,7 @@ Namespace ___codefort
                     f2.StartPosition = FormStartPosition.CenterParent
                     f2.TopMost = True
                     f2.ShowDialog()
+                    f2.Dispose()
                 Catch : End Try
 
             End Try
