@@ -88,7 +88,7 @@ Public Class OpenAndCopyTests
         Assert.Equal(_tree & Environment.NewLine & Path.Combine(_tree, "sub"), Clipboard.GetText())
         _form.copyMd5MenuItem.PerformClick()
         Assert.Equal(Environment.NewLine & "ABC", Clipboard.GetText())
-        _form.CopierMenu.PerformClick()
+        _form.copyFilesMenuItem.PerformClick()
         Assert.Equal({ResultPath(_tree, "a.txt"), ResultPath(Path.Combine(_tree, "sub"), "b.txt")}, Clipboard.GetFileDropList().Cast(Of String)().ToArray())
     End Sub
 
@@ -98,7 +98,7 @@ Public Class OpenAndCopyTests
         Assert.EndsWith(" hello" & Environment.NewLine, MainForm.HexDump(Path.Combine(_tree, "a.txt"), 65536))
         TestSupport.SelectNames(_form, "sub")
         _form.CallHandler("buttonSeachWithCSearcher_Click")
-        Assert.Equal({ResultPath(_tree, "sub")}, _form.FolderBrowserDialog.Items.Cast(Of String)().ToArray())
+        Assert.Equal({ResultPath(_tree, "sub")}, _form.folderList.Items.Cast(Of String)().ToArray())
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose

@@ -41,7 +41,7 @@ Public Class ResultsFileTests
                                       End Sub)
 
         ' CSV, headers, no hidden column; an empty path is refused and the dialog comes back.
-        Answer(Of ExportForm)(Sub() form.buttonExport.PerformClick(),
+        Answer(Of ExportForm)(Sub() form.exportResultsMenuItem.PerformClick(),
                               fill(Function(f) f._csvRadio, "", True, False, False),
                               fill(Function(f) f._csvRadio, ".csv", True, False, False))
         Assert.Contains(_support.Messages, Function(m) m.Contains("Choose the file to export to"))
@@ -53,7 +53,7 @@ Public Class ResultsFileTests
         Assert.StartsWith("a.txt," & data & ",.txt,5 bytes,", body(1))
 
         ' TSV, no headers, hidden Accessed column included.
-        Answer(Of ExportForm)(Sub() form.buttonExport.PerformClick(), fill(Function(f) f._tsvRadio, ".tsv", False, True, False))
+        Answer(Of ExportForm)(Sub() form.exportResultsMenuItem.PerformClick(), fill(Function(f) f._tsvRadio, ".tsv", False, True, False))
         Dim tsv As String() = File.ReadAllLines(out & ".tsv")
         Assert.Equal(2, tsv.Length)
         Assert.Equal(8, tsv.Single(Function(l) l.StartsWith("b,c&d.txt" & ControlChars.Tab & data & ControlChars.Tab)).Split(ControlChars.Tab).Length)
@@ -69,7 +69,7 @@ Public Class ResultsFileTests
         Assert.DoesNotContain("a.txt", html)
 
         ' XML, all results, as saved results are.
-        Answer(Of ExportForm)(Sub() form.buttonExport.PerformClick(), fill(Function(f) f._xmlRadio, ".xml", True, False, False))
+        Answer(Of ExportForm)(Sub() form.exportResultsMenuItem.PerformClick(), fill(Function(f) f._xmlRadio, ".xml", True, False, False))
         Using stream As FileStream = File.OpenRead(out & ".xml")
             Dim rows = CType(New XmlSerializer(GetType(List(Of CSearcher.ResultInfo))).Deserialize(stream), List(Of CSearcher.ResultInfo))
             Assert.Equal({"a.txt:5", "b,c&d.txt:2048"}, rows.Select(Function(r) r.Name & ":" & r.Size).OrderBy(Function(s) s).ToArray())

@@ -39,7 +39,7 @@ Public Class ResultsListTests
         Assert.Equal(File.GetLastWriteTime(Path.Combine(_tree, "big.bin")).ToString(), bigRow.SubItems(4).Text)
         Assert.Equal("", Row("sub").SubItems(3).Text)
         Dim expected As New Dictionary(Of ToolStripMenuItem, String) From {
-            {_form.byteCombo, "2500000"}, {_form.kbCombo, "2.442 KB"}, {_form.mbCombo, "2.38 MB"}, {_form.gbCombo, "0.00 GB"}, {_form.sizeCombo, "2.38 MB"}}
+            {_form.sizeBytesMenuItem, "2500000"}, {_form.sizeKbMenuItem, "2.442 KB"}, {_form.sizeMbMenuItem, "2.38 MB"}, {_form.sizeGbMenuItem, "0.00 GB"}, {_form.sizeAutoMenuItem, "2.38 MB"}}
         For Each format As KeyValuePair(Of ToolStripMenuItem, String) In expected
             format.Key.PerformClick()
             Assert.Equal(format.Value, Row("big.bin").SubItems(3).Text)
@@ -48,16 +48,16 @@ Public Class ResultsListTests
 
     <Fact>
     Public Sub ListFilterNarrowsTheRowsByNameExtensionFolderAndDuplicates()
-        _form.searchNameLike.Text = "A"
+        _form.nameFilterTextBox.Text = "A"
         Assert.Equal({"a.txt", "a.txt"}, TestSupport.ShownNames(_form))
         Assert.Equal("Results (filtered)", _form.groupboxResults.Text)
         _form.pathFilter.Text = "SUB"
         Assert.Equal(1, _form.olvSearchResults.Items.Count)
         _form.clearFolderButton.PerformClick()
-        _form.searchNameLike.Text = ""
-        _form.searchNameNotLike.Text = "log"
+        _form.nameFilterTextBox.Text = ""
+        _form.extensionFilterTextBox.Text = "log"
         Assert.Equal({"b.log"}, TestSupport.ShownNames(_form))
-        _form.searchNameNotLike.Text = ""
+        _form.extensionFilterTextBox.Text = ""
 
         Check("Dup. name+size").Checked = True
         Assert.Equal({"a.txt", "a.txt"}, TestSupport.ShownNames(_form))
@@ -95,7 +95,7 @@ Public Class ResultsListTests
     <Fact>
     Public Sub StatusCountsTheSelectionAndItsSize()
         _form.olvSearchResults.SelectObjects({Model("big.bin"), Model("b.log")})
-        Assert.Equal("2 of 5 objects, Size: 2.38 MB", _form.labelListViewFilter.Text)
+        Assert.Equal("2 of 5 objects, Size: 2.38 MB", _form.labelStatus.Text)
     End Sub
 
     Private Sub Rename(name As String, newName As String)
@@ -142,15 +142,15 @@ Public Class ResultsListTests
     <Fact>
     Public Sub ThePanelsFoldAndUnfold()
         Dim top As Integer = _form.groupboxResults.Top
-        _form.olvColumnHeaderDate.PerformClick()
-        Assert.False(_form.panelInfoOutput.Visible)
+        _form.buttonToggleSearchOptions.PerformClick()
+        Assert.False(_form.panelSearchOptions.Visible)
         Assert.Equal(top - 128, _form.groupboxResults.Top)
-        _form.olvColumnHeader2Date.PerformClick()
+        _form.buttonToggleExcludeOptions.PerformClick()
         Assert.False(_form.panelExcludeOptions.Visible)
         Assert.Equal(top - 192, _form.groupboxResults.Top)
-        _form.olvColumnHeaderDate.PerformClick()
-        _form.olvColumnHeader2Date.PerformClick()
-        Assert.True(_form.panelInfoOutput.Visible AndAlso _form.panelExcludeOptions.Visible)
+        _form.buttonToggleSearchOptions.PerformClick()
+        _form.buttonToggleExcludeOptions.PerformClick()
+        Assert.True(_form.panelSearchOptions.Visible AndAlso _form.panelExcludeOptions.Visible)
         Assert.Equal(top, _form.groupboxResults.Top)
     End Sub
 

@@ -61,19 +61,19 @@ Public Class SearchTests
     <Fact>
     Public Sub SizeContentAndDateFiltersNarrowTheFiles()
         _form.LargerThanCheckBox.Checked = True
-        _form.TextBox2.Text = "5"
-        _form.ComboBox2.SelectedIndex = 0
+        _form.largerThanTextBox.Text = "5"
+        _form.largerThanUnitComboBox.SelectedIndex = 0
         TestSupport.Search(_form, "*", _tree)
         Assert.Equal({"b.log", "c.doc", "f.txt"}, TestSupport.ShownNames(_form))
 
         _form.LargerThanCheckBox.Checked = False
         _form.ContainsCheckBox.Checked = True
-        _form.TextBox1.Text = "needle"
-        _form.MyAsciiCheckBox.Checked = True
-        _form.uCase.Checked = False
+        _form.containingTextBox.Text = "needle"
+        _form.asciiRadio.Checked = True
+        _form.matchCaseCheckBox.Checked = False
         TestSupport.Search(_form, "*", _tree)
         Assert.Equal({"c.doc"}, TestSupport.ShownNames(_form))
-        _form.uCase.Checked = True
+        _form.matchCaseCheckBox.Checked = True
         TestSupport.Search(_form, "*", _tree)
         Assert.Empty(TestSupport.ShownNames(_form))
 
@@ -91,19 +91,19 @@ Public Class SearchTests
             big.SetLength(96L * 1024 * 1024)
         End Using
         _form.ContainsCheckBox.Checked = True
-        _form.TextBox1.Text = "needle"
-        _form.FolderBrowserDialog.Items.Add(_support.Root)
+        _form.containingTextBox.Text = "needle"
+        _form.folderList.Items.Add(_support.Root)
         _form.SearchPatternComboBox.Text = "*.bin"
         _form.PlayPauseSearchButton.PerformClick()
-        _form.PauseSearchButtonMS_toolstrip.PerformClick()
+        _form.pauseMenuItem.PerformClick()
         TestSupport.WaitFor(Function() False, 1)
         Assert.False(_form.PlayPauseSearchButton.Enabled)
-        _form.PauseSearchButtonMS_toolstrip.PerformClick()
+        _form.pauseMenuItem.PerformClick()
         Assert.True(TestSupport.WaitFor(Function() _form.PlayPauseSearchButton.Enabled))
         Assert.StartsWith("Finished in", _form.pbProgressBar.Text)
 
         _form.PlayPauseSearchButton.PerformClick()
-        _form.PauseSearchButtonMS_toolstrip.PerformClick()
+        _form.pauseMenuItem.PerformClick()
         _form.StopButton.PerformClick()
         Assert.True(TestSupport.WaitFor(Function() _form.PlayPauseSearchButton.Enabled))
         Assert.StartsWith("Aborted in", _form.pbProgressBar.Text)
@@ -130,7 +130,7 @@ Public Class SearchTests
         TestSupport.Search(_form, "[abc", _tree)
         Assert.Contains(_support.Messages, Function(m) m.Contains("Invalid pattern"))
 
-        _form.FolderBrowserDialog.Items.Clear()
+        _form.folderList.Items.Clear()
         _form.PlayPauseSearchButton.PerformClick()
         Assert.Contains(_support.Messages, Function(m) m.Contains("Please choose folders to search in!"))
     End Sub

@@ -13,8 +13,8 @@ Public Class StartTests
         first.Bounds = New Drawing.Rectangle(40, 50, 900, 650)
         first.IncludeSubDirsCheckbox.Checked = False
         first.ComboBoxExtendedSearchPatternMode.SelectedIndex = 2
-        first.TextBox2.Text = "123"
-        first.ComboBox2.SelectedIndex = 3
+        first.largerThanTextBox.Text = "123"
+        first.largerThanUnitComboBox.SelectedIndex = 3
         first.SearchAdvancedTabControl.SelectedIndex = 1
         first.Configuration.listLastPatterns.Add("*.log")
         first.Configuration.listLastSearchDirs.Add("/tmp|/var")
@@ -27,11 +27,11 @@ Public Class StartTests
         Assert.Equal(New Drawing.Rectangle(40, 50, 900, 650), second.Bounds)
         Assert.False(second.IncludeSubDirsCheckbox.Checked)
         Assert.Equal(2, second.ComboBoxExtendedSearchPatternMode.SelectedIndex)
-        Assert.Equal("123", second.TextBox2.Text)
-        Assert.Equal(3, second.ComboBox2.SelectedIndex)
+        Assert.Equal("123", second.largerThanTextBox.Text)
+        Assert.Equal(3, second.largerThanUnitComboBox.SelectedIndex)
         Assert.Equal(1, second.SearchAdvancedTabControl.SelectedIndex)
         Assert.Equal("*.log", second.SearchPatternComboBox.Text)
-        Assert.Equal(New Object() {"/tmp|/var"}, second.tbLastSearchDirs.Items.Cast(Of Object)().ToArray())
+        Assert.Equal(New Object() {"/tmp|/var"}, second.lastSearchDirsComboBox.Items.Cast(Of Object)().ToArray())
         Assert.Equal(123, second.columnPath.Width)
         second.Close()
     End Sub

@@ -70,8 +70,8 @@ Public Class TestSupport
     ''' Starts a search of the folders through the Search button and waits for its end.
     ''' </summary>
     Public Shared Sub Search(form As MainForm, pattern As String, ParamArray folders As String())
-        form.FolderBrowserDialog.Items.Clear()
-        form.FolderBrowserDialog.Items.AddRange(folders)
+        form.folderList.Items.Clear()
+        form.folderList.Items.AddRange(folders)
         form.SearchPatternComboBox.Text = pattern
         form.PlayPauseSearchButton.PerformClick()
         Assert.True(WaitFor(Function() form.PlayPauseSearchButton.Enabled), "search did not end")

@@ -35,15 +35,15 @@ Public Class ToolsTests
     <Fact>
     Public Sub RegexHelperListsMatchesAddAppendsWithABarAndReplaceReplacesTheBoxOfItsButton()
         _form.SearchPatternComboBox.Text = "*.txt"
-        Dim listed As String = UseRegexHelper(_form.PatternOptionControl1, "a\d+", "Add")
+        Dim listed As String = UseRegexHelper(_form.buttonRegexPattern, "a\d+", "Add")
         Assert.Contains("a12 found at positions 0", listed)
         Assert.Contains("a3 found at positions 14", listed)
 
         _form.ExcludeFilesCheckbox.Checked = True
         _form.ExcludeFoldersCheckbox.Checked = True
-        UseRegexHelper(_form.AddFilesToExcludeList, "tmp$", "Add")
+        UseRegexHelper(_form.buttonRegexExcludeFiles, "tmp$", "Add")
         _form.ExcludeFoldersComboBox.Text = "old"
-        UseRegexHelper(_form.addFoldersToExcludeList, "new", "Replace")
+        UseRegexHelper(_form.buttonRegexExcludeFolders, "new", "Replace")
         Assert.Equal({"*.txt|a\d+", "tmp$", "new"}, {_form.SearchPatternComboBox.Text, _form.ExcludeFilesComboBox.Text, _form.ExcludeFoldersComboBox.Text})
     End Sub
 
@@ -125,7 +125,7 @@ Public Class ToolsTests
         Assert.Equal({"a.txt", "c.txt", "d.txt"}, run({tree, "/namepattern:*.txt", "/startnow"}))
         Assert.Equal({"d.txt"}, run({"/startnow", "/SearchFiles:OFF", tree}))
         Assert.Equal({"a.txt", "b.log"}, run({tree, "/searchmode:regex", "/namepattern:^[ab]\.", "/searchfiles:", "on", "/insubfolders:off", "/startnow"}))
-        Assert.Equal({tree}, _form.FolderBrowserDialog.Items.Cast(Of String)().ToArray())
+        Assert.Equal({tree}, _form.folderList.Items.Cast(Of String)().ToArray())
     End Sub
 
     <Fact>
@@ -134,22 +134,22 @@ Public Class ToolsTests
                                   "/searchfiles:maybe", Path.Combine(_support.Root, "missing"), "/alldrivers"})
         Assert.Equal(New Object() {1, False, False, True, True, 0},
                      {_form.ComboBoxExtendedSearchPatternMode.SelectedIndex, _form.m_CheckBoxShowDir.Checked, _form.IncludeSubDirsCheckbox.Checked, _form.m_CheckBoxShowFiles.Checked, _form.Visible, _support.Messages.Count})
-        Assert.Contains("/", _form.FolderBrowserDialog.Items.Cast(Of String)())
+        Assert.Contains("/", _form.folderList.Items.Cast(Of String)())
     End Sub
 
     <Fact>
     Public Sub CriteriaAndRestrictionsSavedFromOneWindowLoadIntoAnotherAndABadFileChangesNothing()
         _form.SearchPatternComboBox.Text = "*.cs|*.vb"
-        _form.FolderBrowserDialog.Items.AddRange({_support.Root, "/tmp"})
+        _form.folderList.Items.AddRange({_support.Root, "/tmp"})
         _form.ComboBoxExtendedSearchPatternMode.SelectedIndex = 2
         _form.IncludeSubDirsCheckbox.Checked = False
         _form.m_CheckBoxShowDir.Checked = False
         _form.ContainsCheckBox.Checked = True
-        _form.TextBox1.Text = "needle"
-        _form.MyUnicodeCheckBox.Checked = True
+        _form.containingTextBox.Text = "needle"
+        _form.unicodeRadio.Checked = True
         _form.LargerThanCheckBox.Checked = True
-        _form.TextBox2.Text = "10"
-        _form.ComboBox2.SelectedIndex = 1
+        _form.largerThanTextBox.Text = "10"
+        _form.largerThanUnitComboBox.SelectedIndex = 1
         _form.olderthanAccessedCheckBox.Checked = True
         _form.olderthanAccessedDate.Value = New Date(2020, 5, 6, 7, 8, 9)
         _form.ExcludeFoldersCheckbox.Checked = True

@@ -21,10 +21,10 @@ Public Class TrayTests
         form.WindowState = FormWindowState.Minimized
         TestSupport.WaitFor(Function() Not form.Visible, 5)
         Assert.False(form.Visible)
-        Assert.True(form.notiftry.Visible)
-        form.notiftry.ContextMenuStrip.Items(0).PerformClick()
+        Assert.True(form.trayIcon.Visible)
+        form.trayIcon.ContextMenuStrip.Items(0).PerformClick()
         Assert.True(form.Visible)
-        Assert.False(form.notiftry.Visible)
+        Assert.False(form.trayIcon.Visible)
         Assert.Equal(FormWindowState.Normal, form.WindowState)
 
         form.alwaysOnTopCheckBox.Checked = True
@@ -32,9 +32,9 @@ Public Class TrayTests
 
         form.WindowState = FormWindowState.Minimized
         TestSupport.WaitFor(Function() Not form.Visible, 5)
-        form.notiftry.ContextMenuStrip.Items(1).PerformClick()
+        form.trayIcon.ContextMenuStrip.Items(1).PerformClick()
         Assert.True(form.IsDisposed OrElse Not form.Visible)
-        Assert.False(form.notiftry.Visible)
+        Assert.False(form.trayIcon.Visible)
         Assert.True(File.Exists(CSearcher.SettingsStore.SettingsFile))
     End Sub
 

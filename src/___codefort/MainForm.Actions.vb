@@ -49,19 +49,19 @@ Namespace ___codefort
             ComboBoxExcludeNamePatternMode.SelectedIndex = Configuration.ExcludeNamePatternMode
             ComboBoxExcludeSubFolderPatternMode.SelectedIndex = Configuration.ExcludeSubFolderPatternMode
 
-            TextBox1.Text = Configuration.ContainingText
-            MyAsciiCheckBox.Checked = Configuration.AsciiChecked
-            MyUnicodeCheckBox.Checked = Configuration.UnicodeChecked
-            uCase.Checked = Configuration.UnicodeCase
-            notTextBox1.Text = Configuration.notContainingText
-            notAsciiCheckBox.Checked = Configuration.notAsciiChecked
-            notUnicodeCheckBox.Checked = Configuration.notUnicodeChecked
-            uCaseNot.Checked = Configuration.notUnicodeCase
+            containingTextBox.Text = Configuration.ContainingText
+            asciiRadio.Checked = Configuration.AsciiChecked
+            unicodeRadio.Checked = Configuration.UnicodeChecked
+            matchCaseCheckBox.Checked = Configuration.UnicodeCase
+            notContainingTextBox.Text = Configuration.notContainingText
+            notAsciiRadio.Checked = Configuration.notAsciiChecked
+            notUnicodeRadio.Checked = Configuration.notUnicodeChecked
+            notMatchCaseCheckBox.Checked = Configuration.notUnicodeCase
 
-            TextBox2.Text = Configuration.TextBoxLargerthan
-            TextBox3.Text = Configuration.TextBoxSmallerthan
-            ComboBox2.SelectedIndex = Configuration.ComboLargerthan
-            ComboBox1.SelectedIndex = Configuration.ComboSmallerthan
+            largerThanTextBox.Text = Configuration.TextBoxLargerthan
+            smallerThanTextBox.Text = Configuration.TextBoxSmallerthan
+            largerThanUnitComboBox.SelectedIndex = Configuration.ComboLargerthan
+            smallerThanUnitComboBox.SelectedIndex = Configuration.ComboSmallerthan
 
             SearchPatternComboBox.Items.AddRange(Configuration.listLastPatterns.ToArray())
             ExcludeFilesComboBox.Items.AddRange(Configuration.listLastExcludesFiles.ToArray())
@@ -73,8 +73,8 @@ Namespace ___codefort
         End Sub
 
         Private Sub RefreshFolderList(ByVal sender As Object, ByVal e As EventArgs)
-            tbLastSearchDirs.Items.Clear()
-            tbLastSearchDirs.Items.AddRange(Configuration.listLastSearchDirs.ToArray())
+            lastSearchDirsComboBox.Items.Clear()
+            lastSearchDirsComboBox.Items.AddRange(Configuration.listLastSearchDirs.ToArray())
         End Sub
 
         Private Function GetResultsCopy() As List(Of ResultInfo)
@@ -121,7 +121,7 @@ Namespace ___codefort
                 _refreshedCount = _results.Count
                 RefreshResults(Me, Nothing)
             End If
-            Dim etime As TimeSpan = Stopped.Elapsed
+            Dim etime As TimeSpan = searchStopwatch.Elapsed
             Dim folder As String = If(SearchWorker.CurrentSession Is Nothing, "", SearchWorker.CurrentSession.Text)
             pbProgressBar.Text = String.Format("{0} {1:00}:{2:00}:{3:00} {4}", If(SearchWorker.Paused, "Paused", "Searching..."), etime.Hours, etime.Minutes, etime.Seconds, folder)
             If Not PlayPauseSearchButton.Enabled Then UITimer.Start()
@@ -130,12 +130,12 @@ Namespace ___codefort
         Private Sub OnPauseSearchClick(ByVal sender As Object, ByVal e As EventArgs)
             SearchWorker.Paused = Not SearchWorker.Paused
             If SearchWorker.Paused Then
-                Stopped.Stop()
-                PauseSearchButtonMS_toolstrip.Text = " Resume"
+                searchStopwatch.Stop()
+                pauseMenuItem.Text = " Resume"
                 ShellNative.SetProgressState(Handle, ShellNative.ShellFlags.Paused)
             Else
-                Stopped.Start()
-                PauseSearchButtonMS_toolstrip.Text = " Pause"
+                searchStopwatch.Start()
+                pauseMenuItem.Text = " Pause"
                 ShellNative.SetProgressState(Handle, ShellNative.ShellFlags.Indeterminate)
             End If
         End Sub
@@ -158,11 +158,11 @@ Namespace ___codefort
         ''' A folder set picked from the history replaces the folder list.
         ''' </summary>
         Private Sub OnFolderSetPicked(ByVal sender As Object, ByVal e As EventArgs)
-            If tbLastSearchDirs.SelectedItem Is Nothing Then
+            If lastSearchDirsComboBox.SelectedItem Is Nothing Then
                 Return
             End If
-            FolderBrowserDialog.Items.Clear()
-            For Each folder As String In tbLastSearchDirs.SelectedItem.ToString().Split("|"c)
+            folderList.Items.Clear()
+            For Each folder As String In lastSearchDirsComboBox.SelectedItem.ToString().Split("|"c)
                 AddSearchFolder(folder)
             Next
         End Sub
@@ -171,7 +171,7 @@ Namespace ___codefort
         ''' Enter in the history box adds the folders typed there (split on "|") to the list.
         ''' </summary>
         Private Sub buttonSetSearchFolder_Click(ByVal sender As Object, ByVal e As EventArgs)
-            For Each folder As String In tbLastSearchDirs.Text.Split("|"c)
+            For Each folder As String In lastSearchDirsComboBox.Text.Split("|"c)
                 If folder.Trim().Length > 0 Then
                     AddSearchFolder(folder.Trim())
                 End If
@@ -189,10 +189,10 @@ Namespace ___codefort
             newerthanAccessedDate.Enabled = newerthanAccessedCheckBox.Checked
             olderthanAccessedDate.Enabled = olderthanAccessedCheckBox.Checked
             ExcludeFilesComboBox.Enabled = ExcludeFilesCheckbox.Checked
-            AddFilesToExcludeList.Enabled = ExcludeFilesCheckbox.Checked
+            buttonRegexExcludeFiles.Enabled = ExcludeFilesCheckbox.Checked
             ComboBoxExcludeNamePatternMode.Enabled = ExcludeFilesCheckbox.Checked
             ExcludeFoldersComboBox.Enabled = ExcludeFoldersCheckbox.Checked
-            addFoldersToExcludeList.Enabled = ExcludeFoldersCheckbox.Checked
+            buttonRegexExcludeFolders.Enabled = ExcludeFoldersCheckbox.Checked
             ComboBoxExcludeSubFolderPatternMode.Enabled = ExcludeFoldersCheckbox.Checked
         End Sub
 
@@ -221,17 +221,17 @@ Namespace ___codefort
         ''' Folds and unfolds the exclude panel; the mirror of TogglePanel for the second panel.
         ''' </summary>
         Private Sub SortPathsCachedByDateDesc(ByVal sender As Object, ByVal e As EventArgs)
-            If (olvColumnHeader2Date.ImageIndex = 38) Then
-                Me.panelExcludeOptions.Height = CInt(Me.panelExcludeOptions.Height - 64)
-                olvColumnHeader2Date.ImageIndex = 39
+            If (buttonToggleExcludeOptions.ImageIndex = 38) Then
+                Me.panelExcludeOptions.Height = Me.panelExcludeOptions.Height - 64
+                buttonToggleExcludeOptions.ImageIndex = 39
                 Me.groupboxResults.Location = New Point(Me.groupboxResults.Location.X, Me.groupboxResults.Location.Y - 64)
-                Me.groupboxResults.Height = CInt(Me.groupboxResults.Height + 64)
+                Me.groupboxResults.Height = Me.groupboxResults.Height + 64
                 Me.panelExcludeOptions.Visible = False
             Else
-                Me.panelExcludeOptions.Height = CInt(Me.panelExcludeOptions.Height + 64)
-                olvColumnHeader2Date.ImageIndex = 38
+                Me.panelExcludeOptions.Height = Me.panelExcludeOptions.Height + 64
+                buttonToggleExcludeOptions.ImageIndex = 38
                 Me.groupboxResults.Location = New Point(Me.groupboxResults.Location.X, Me.groupboxResults.Location.Y + 64)
-                Me.groupboxResults.Height = CInt(Me.groupboxResults.Height - 64)
+                Me.groupboxResults.Height = Me.groupboxResults.Height - 64
                 Me.panelExcludeOptions.Visible = True
             End If
         End Sub
@@ -409,7 +409,7 @@ Namespace ___codefort
         End Sub
 
         Private Sub buttonSeachWithCSearcher_Click(ByVal sender As Object, ByVal e As EventArgs)
-            FolderBrowserDialog.Items.Clear()
+            folderList.Items.Clear()
             For Each result As ResultInfo In SelectedResults()
                 If Not result.isfile Then
                     AddSearchFolder(result.Path)
@@ -433,15 +433,15 @@ Namespace ___codefort
             Dim menu As New ContextMenuStrip()
             menu.Items.Add("Restore", Nothing, AddressOf RestoreFromTray)
             menu.Items.Add("Exit", Nothing, AddressOf OnExitClick)
-            notiftry.ContextMenuStrip = menu
+            trayIcon.ContextMenuStrip = menu
         End Sub
 
         ''' <summary>
         ''' Minimizing hides the window into the tray; RestoreFromTray brings it back.
         ''' </summary>
         Private Sub OnMainFormResize(ByVal sender As Object, ByVal e As EventArgs)
-            If WindowState = FormWindowState.Minimized AndAlso Not notiftry.Visible Then
-                notiftry.Visible = True
+            If WindowState = FormWindowState.Minimized AndAlso Not trayIcon.Visible Then
+                trayIcon.Visible = True
                 ShowInTaskbar = False
                 Hide()
             End If

@@ -8,17 +8,17 @@ Namespace ___codefort
         Private components As System.ComponentModel.IContainer
         Friend mainMenu As MenuStrip
         Friend fileMenu As ToolStripMenuItem
-        Friend buttonLoadResults As ToolStripMenuItem
-        Friend buttonSaveResults As ToolStripMenuItem
-        Friend buttonExport As ToolStripMenuItem
+        Friend loadResultsMenuItem As ToolStripMenuItem
+        Friend saveResultsMenuItem As ToolStripMenuItem
+        Friend exportResultsMenuItem As ToolStripMenuItem
         Friend saveCriteriaMenuItem As ToolStripMenuItem
         Friend loadCriteriaMenuItem As ToolStripMenuItem
         Friend saveRestrictionsMenuItem As ToolStripMenuItem
         Friend loadRestrictionsMenuItem As ToolStripMenuItem
         Friend exitMenuItem As ToolStripMenuItem
-        Friend StopSearchButtonMS_toolstrip As ToolStripMenuItem
-        Friend PauseSearchButtonMS_toolstrip As ToolStripMenuItem
-        Friend buttonResultResultMenu As ToolStripMenuItem
+        Friend searchMenuItem As ToolStripMenuItem
+        Friend pauseMenuItem As ToolStripMenuItem
+        Friend resultsMenu As ToolStripMenuItem
         Friend openMenuItem As ToolStripMenuItem
         Friend openFolderMenuItem As ToolStripMenuItem
         Friend openWithMenuItem As ToolStripMenuItem
@@ -26,7 +26,7 @@ Namespace ___codefort
         Friend copyPathMenuItem As ToolStripMenuItem
         Friend copyFolderMenuItem As ToolStripMenuItem
         Friend copyMd5MenuItem As ToolStripMenuItem
-        Friend CopierMenu As ToolStripMenuItem
+        Friend copyFilesMenuItem As ToolStripMenuItem
         Friend cutMenuItem As ToolStripMenuItem
         Friend md5MenuItem As ToolStripMenuItem
         Friend renameMenuItem As ToolStripMenuItem
@@ -34,13 +34,13 @@ Namespace ___codefort
         Friend removeMenuItem As ToolStripMenuItem
         Friend exportMenuItem As ToolStripMenuItem
         Friend viewMenu As ToolStripMenuItem
-        Friend toolstripFillSpace As ToolStripMenuItem
+        Friend fillFreeSpaceMenuItem As ToolStripMenuItem
         Friend sizeFormatMenu As ToolStripMenuItem
-        Friend sizeCombo As ToolStripMenuItem
-        Friend byteCombo As ToolStripMenuItem
-        Friend kbCombo As ToolStripMenuItem
-        Friend mbCombo As ToolStripMenuItem
-        Friend gbCombo As ToolStripMenuItem
+        Friend sizeAutoMenuItem As ToolStripMenuItem
+        Friend sizeBytesMenuItem As ToolStripMenuItem
+        Friend sizeKbMenuItem As ToolStripMenuItem
+        Friend sizeMbMenuItem As ToolStripMenuItem
+        Friend sizeGbMenuItem As ToolStripMenuItem
         Friend chartsMenuItem As ToolStripMenuItem
         Friend toolsMenu As ToolStripMenuItem
         Friend registerMenuItem As ToolStripMenuItem
@@ -51,44 +51,44 @@ Namespace ___codefort
         Friend addFolderMenuItem As ToolStripMenuItem
         Friend removeFolderMenuItem As ToolStripMenuItem
         Friend clearFoldersMenuItem As ToolStripMenuItem
-        Friend FolderBrowserDialogUtilitiesMenu As ContextMenuStrip
+        Friend folderListMenu As ContextMenuStrip
         Friend panelTop As Panel
-        Friend panelInfoOutput As Panel
+        Friend panelSearchOptions As Panel
         Friend panelExcludeOptions As Panel
         Friend statusPanel As Panel
         Friend asciiPanel As Panel
         Friend notAsciiPanel As Panel
         Friend labelFolders As Label
         Friend labelPattern As Label
-        Friend PatternOptionControl2 As Label
-        Friend SearchOptionControl1 As Label
-        Friend SearchOptionControl2 As Label
-        Friend SearchOptionControl3 As Label
-        Friend SearchOptionControl4 As Label
+        Friend labelMode As Label
+        Friend labelLimits As Label
+        Friend labelModified As Label
+        Friend labelCreated As Label
+        Friend labelAccessed As Label
         Friend labelName As Label
         Friend labelExt As Label
         Friend labelFolder As Label
-        Friend buttonResultListMenu As Label
-        Friend labelListViewFilter As Label
-        Friend FolderBrowserDialog As ListBox
-        Friend FolderOptionsControl As FlowLayoutPanel
+        Friend labelFiltered As Label
+        Friend labelStatus As Label
+        Friend folderList As ListBox
+        Friend folderButtonsPanel As FlowLayoutPanel
         Friend buttonAddFolder As Button
         Friend buttonRemoveFolder As Button
         Friend buttonClearFolders As Button
-        Friend PatternOptionControl1 As Button
+        Friend buttonRegexPattern As Button
         Friend PlayPauseSearchButton As Button
         Friend StopButton As Button
-        Friend olvColumnHeaderDate As Button
-        Friend olvColumnHeader2Date As Button
-        Friend AddFilesToExcludeList As Button
-        Friend addFoldersToExcludeList As Button
+        Friend buttonToggleSearchOptions As Button
+        Friend buttonToggleExcludeOptions As Button
+        Friend buttonRegexExcludeFiles As Button
+        Friend buttonRegexExcludeFolders As Button
         Friend clearNameButton As Button
         Friend clearFolderButton As Button
-        Friend tbLastSearchDirs As ComboBox
+        Friend lastSearchDirsComboBox As ComboBox
         Friend SearchPatternComboBox As ComboBox
         Friend ComboBoxExtendedSearchPatternMode As ComboBox
-        Friend ComboBox2 As ComboBox
-        Friend ComboBox1 As ComboBox
+        Friend largerThanUnitComboBox As ComboBox
+        Friend smallerThanUnitComboBox As ComboBox
         Friend ExcludeFilesComboBox As ComboBox
         Friend ComboBoxExcludeNamePatternMode As ComboBox
         Friend ExcludeFoldersComboBox As ComboBox
@@ -105,31 +105,31 @@ Namespace ___codefort
         Friend LargerThanCheckBox As CheckBox
         Friend SmallerCheckBox As CheckBox
         Friend ContainsCheckBox As CheckBox
-        Friend uCase As CheckBox
+        Friend matchCaseCheckBox As CheckBox
         Friend notContainsCheckBox As CheckBox
-        Friend uCaseNot As CheckBox
+        Friend notMatchCaseCheckBox As CheckBox
         Friend NoSaveOptionsCheckBox As CheckBox
         Friend noErrorCheckBox As CheckBox
         Friend alwaysOnTopCheckBox As CheckBox
-        Friend AlwaysShowCachedResultsCheckbox As CheckBox
+        Friend foldPanelsCheckBox As CheckBox
         Friend ExcludeFilesCheckbox As CheckBox
         Friend ExcludeFoldersCheckbox As CheckBox
-        Friend MyAsciiCheckBox As RadioButton
-        Friend MyUnicodeCheckBox As RadioButton
-        Friend notAsciiCheckBox As RadioButton
-        Friend notUnicodeCheckBox As RadioButton
+        Friend asciiRadio As RadioButton
+        Friend unicodeRadio As RadioButton
+        Friend notAsciiRadio As RadioButton
+        Friend notUnicodeRadio As RadioButton
         Friend NewerThanDate As DateTimePicker
         Friend OlderThanDate As DateTimePicker
         Friend newerthanCreatedDate As DateTimePicker
         Friend olderthanCreatedDate As DateTimePicker
         Friend newerthanAccessedDate As DateTimePicker
         Friend olderthanAccessedDate As DateTimePicker
-        Friend TextBox1 As TextBox
-        Friend TextBox2 As TextBox
-        Friend TextBox3 As TextBox
-        Friend notTextBox1 As TextBox
-        Friend searchNameLike As TextBox
-        Friend searchNameNotLike As TextBox
+        Friend containingTextBox As TextBox
+        Friend largerThanTextBox As TextBox
+        Friend smallerThanTextBox As TextBox
+        Friend notContainingTextBox As TextBox
+        Friend nameFilterTextBox As TextBox
+        Friend extensionFilterTextBox As TextBox
         Friend pathFilter As TextBox
         Friend SearchAdvancedTabControl As TabControl
         Friend datesTab As TabPage
@@ -148,14 +148,14 @@ Namespace ___codefort
         Friend pbProgressBar As StatusProgressBar
         Friend MaxResultsInput As LabeledTextBox
         Friend MaxDepthInput As LabeledTextBox
-        Friend notiftry As NotifyIcon
+        Friend trayIcon As NotifyIcon
         Friend UITimer As Timer
         Friend resultsListViewImageList As ImageList
 
         ''' <summary>
         ''' Times the running search; the status shows its elapsed time.
         ''' </summary>
-        Private Stopped As New Stopwatch()
+        Private searchStopwatch As New Stopwatch()
         Private ClosingPleaseWait As Boolean
         Private _statusText As New System.Text.StringBuilder()
         Private _selectedSize As Long
@@ -172,17 +172,17 @@ Namespace ___codefort
             Me.components = New System.ComponentModel.Container()
             Me.mainMenu = New MenuStrip()
             Me.fileMenu = New ToolStripMenuItem()
-            Me.buttonLoadResults = New ToolStripMenuItem()
-            Me.buttonSaveResults = New ToolStripMenuItem()
-            Me.buttonExport = New ToolStripMenuItem()
+            Me.loadResultsMenuItem = New ToolStripMenuItem()
+            Me.saveResultsMenuItem = New ToolStripMenuItem()
+            Me.exportResultsMenuItem = New ToolStripMenuItem()
             Me.saveCriteriaMenuItem = New ToolStripMenuItem()
             Me.loadCriteriaMenuItem = New ToolStripMenuItem()
             Me.saveRestrictionsMenuItem = New ToolStripMenuItem()
             Me.loadRestrictionsMenuItem = New ToolStripMenuItem()
             Me.exitMenuItem = New ToolStripMenuItem()
-            Me.StopSearchButtonMS_toolstrip = New ToolStripMenuItem()
-            Me.PauseSearchButtonMS_toolstrip = New ToolStripMenuItem()
-            Me.buttonResultResultMenu = New ToolStripMenuItem()
+            Me.searchMenuItem = New ToolStripMenuItem()
+            Me.pauseMenuItem = New ToolStripMenuItem()
+            Me.resultsMenu = New ToolStripMenuItem()
             Me.openMenuItem = New ToolStripMenuItem()
             Me.openFolderMenuItem = New ToolStripMenuItem()
             Me.openWithMenuItem = New ToolStripMenuItem()
@@ -190,7 +190,7 @@ Namespace ___codefort
             Me.copyPathMenuItem = New ToolStripMenuItem()
             Me.copyFolderMenuItem = New ToolStripMenuItem()
             Me.copyMd5MenuItem = New ToolStripMenuItem()
-            Me.CopierMenu = New ToolStripMenuItem()
+            Me.copyFilesMenuItem = New ToolStripMenuItem()
             Me.cutMenuItem = New ToolStripMenuItem()
             Me.md5MenuItem = New ToolStripMenuItem()
             Me.renameMenuItem = New ToolStripMenuItem()
@@ -198,13 +198,13 @@ Namespace ___codefort
             Me.removeMenuItem = New ToolStripMenuItem()
             Me.exportMenuItem = New ToolStripMenuItem()
             Me.viewMenu = New ToolStripMenuItem()
-            Me.toolstripFillSpace = New ToolStripMenuItem()
+            Me.fillFreeSpaceMenuItem = New ToolStripMenuItem()
             Me.sizeFormatMenu = New ToolStripMenuItem()
-            Me.sizeCombo = New ToolStripMenuItem()
-            Me.byteCombo = New ToolStripMenuItem()
-            Me.kbCombo = New ToolStripMenuItem()
-            Me.mbCombo = New ToolStripMenuItem()
-            Me.gbCombo = New ToolStripMenuItem()
+            Me.sizeAutoMenuItem = New ToolStripMenuItem()
+            Me.sizeBytesMenuItem = New ToolStripMenuItem()
+            Me.sizeKbMenuItem = New ToolStripMenuItem()
+            Me.sizeMbMenuItem = New ToolStripMenuItem()
+            Me.sizeGbMenuItem = New ToolStripMenuItem()
             Me.chartsMenuItem = New ToolStripMenuItem()
             Me.toolsMenu = New ToolStripMenuItem()
             Me.registerMenuItem = New ToolStripMenuItem()
@@ -216,42 +216,42 @@ Namespace ___codefort
             Me.removeFolderMenuItem = New ToolStripMenuItem()
             Me.clearFoldersMenuItem = New ToolStripMenuItem()
             Me.panelTop = New Panel()
-            Me.panelInfoOutput = New Panel()
+            Me.panelSearchOptions = New Panel()
             Me.panelExcludeOptions = New Panel()
             Me.statusPanel = New Panel()
             Me.asciiPanel = New Panel()
             Me.notAsciiPanel = New Panel()
             Me.labelFolders = New Label()
             Me.labelPattern = New Label()
-            Me.PatternOptionControl2 = New Label()
-            Me.SearchOptionControl1 = New Label()
-            Me.SearchOptionControl2 = New Label()
-            Me.SearchOptionControl3 = New Label()
-            Me.SearchOptionControl4 = New Label()
+            Me.labelMode = New Label()
+            Me.labelLimits = New Label()
+            Me.labelModified = New Label()
+            Me.labelCreated = New Label()
+            Me.labelAccessed = New Label()
             Me.labelName = New Label()
             Me.labelExt = New Label()
             Me.labelFolder = New Label()
-            Me.buttonResultListMenu = New Label()
-            Me.labelListViewFilter = New Label()
-            Me.FolderBrowserDialog = New ListBox()
-            Me.FolderOptionsControl = New FlowLayoutPanel()
+            Me.labelFiltered = New Label()
+            Me.labelStatus = New Label()
+            Me.folderList = New ListBox()
+            Me.folderButtonsPanel = New FlowLayoutPanel()
             Me.buttonAddFolder = New Button()
             Me.buttonRemoveFolder = New Button()
             Me.buttonClearFolders = New Button()
-            Me.PatternOptionControl1 = New Button()
+            Me.buttonRegexPattern = New Button()
             Me.PlayPauseSearchButton = New Button()
             Me.StopButton = New Button()
-            Me.olvColumnHeaderDate = New Button()
-            Me.olvColumnHeader2Date = New Button()
-            Me.AddFilesToExcludeList = New Button()
-            Me.addFoldersToExcludeList = New Button()
+            Me.buttonToggleSearchOptions = New Button()
+            Me.buttonToggleExcludeOptions = New Button()
+            Me.buttonRegexExcludeFiles = New Button()
+            Me.buttonRegexExcludeFolders = New Button()
             Me.clearNameButton = New Button()
             Me.clearFolderButton = New Button()
-            Me.tbLastSearchDirs = New ComboBox()
+            Me.lastSearchDirsComboBox = New ComboBox()
             Me.SearchPatternComboBox = New ComboBox()
             Me.ComboBoxExtendedSearchPatternMode = New ComboBox()
-            Me.ComboBox2 = New ComboBox()
-            Me.ComboBox1 = New ComboBox()
+            Me.largerThanUnitComboBox = New ComboBox()
+            Me.smallerThanUnitComboBox = New ComboBox()
             Me.ExcludeFilesComboBox = New ComboBox()
             Me.ComboBoxExcludeNamePatternMode = New ComboBox()
             Me.ExcludeFoldersComboBox = New ComboBox()
@@ -268,31 +268,31 @@ Namespace ___codefort
             Me.LargerThanCheckBox = New CheckBox()
             Me.SmallerCheckBox = New CheckBox()
             Me.ContainsCheckBox = New CheckBox()
-            Me.uCase = New CheckBox()
+            Me.matchCaseCheckBox = New CheckBox()
             Me.notContainsCheckBox = New CheckBox()
-            Me.uCaseNot = New CheckBox()
+            Me.notMatchCaseCheckBox = New CheckBox()
             Me.NoSaveOptionsCheckBox = New CheckBox()
             Me.noErrorCheckBox = New CheckBox()
             Me.alwaysOnTopCheckBox = New CheckBox()
-            Me.AlwaysShowCachedResultsCheckbox = New CheckBox()
+            Me.foldPanelsCheckBox = New CheckBox()
             Me.ExcludeFilesCheckbox = New CheckBox()
             Me.ExcludeFoldersCheckbox = New CheckBox()
-            Me.MyAsciiCheckBox = New RadioButton()
-            Me.MyUnicodeCheckBox = New RadioButton()
-            Me.notAsciiCheckBox = New RadioButton()
-            Me.notUnicodeCheckBox = New RadioButton()
+            Me.asciiRadio = New RadioButton()
+            Me.unicodeRadio = New RadioButton()
+            Me.notAsciiRadio = New RadioButton()
+            Me.notUnicodeRadio = New RadioButton()
             Me.NewerThanDate = New DateTimePicker()
             Me.OlderThanDate = New DateTimePicker()
             Me.newerthanCreatedDate = New DateTimePicker()
             Me.olderthanCreatedDate = New DateTimePicker()
             Me.newerthanAccessedDate = New DateTimePicker()
             Me.olderthanAccessedDate = New DateTimePicker()
-            Me.TextBox1 = New TextBox()
-            Me.TextBox2 = New TextBox()
-            Me.TextBox3 = New TextBox()
-            Me.notTextBox1 = New TextBox()
-            Me.searchNameLike = New TextBox()
-            Me.searchNameNotLike = New TextBox()
+            Me.containingTextBox = New TextBox()
+            Me.largerThanTextBox = New TextBox()
+            Me.smallerThanTextBox = New TextBox()
+            Me.notContainingTextBox = New TextBox()
+            Me.nameFilterTextBox = New TextBox()
+            Me.extensionFilterTextBox = New TextBox()
             Me.pathFilter = New TextBox()
             Me.SearchAdvancedTabControl = New TabControl()
             Me.datesTab = New TabPage()
@@ -300,7 +300,7 @@ Namespace ___codefort
             Me.ContentFilterTab = New TabPage()
             Me.optionsTab = New TabPage()
             Me.groupboxResults = New GroupBox()
-            Me.FolderBrowserDialogUtilitiesMenu = New ContextMenuStrip(Me.components)
+            Me.folderListMenu = New ContextMenuStrip(Me.components)
             Me.olvSearchResults = New ObjectListView()
             Me._nameColumn = New OLVColumn()
             Me.columnPath = New OLVColumn()
@@ -313,7 +313,7 @@ Namespace ___codefort
             Me.pbProgressBar = New StatusProgressBar()
             Me.MaxResultsInput = New LabeledTextBox("Keep max results:", "0 or empty keeps every result")
             Me.MaxDepthInput = New LabeledTextBox("Max subfolder depth:", "0 or empty searches every subfolder level")
-            Me.notiftry = New NotifyIcon(Me.components)
+            Me.trayIcon = New NotifyIcon(Me.components)
             Me.UITimer = New Timer(Me.components)
             Me.resultsListViewImageList = New ImageList(Me.components)
             Me._duplicateNameCheck = New CheckBox()
@@ -334,20 +334,20 @@ Namespace ___codefort
             '
             Me.mainMenu.ImageList = Me.resultsListViewImageList
             Me.fileMenu.Text = "&File"
-            Me.buttonLoadResults.Text = "&Load results..."
-            Me.buttonSaveResults.Text = "&Save results..."
-            Me.buttonExport.Text = "&Export results..."
+            Me.loadResultsMenuItem.Text = "&Load results..."
+            Me.saveResultsMenuItem.Text = "&Save results..."
+            Me.exportResultsMenuItem.Text = "&Export results..."
             Me.saveCriteriaMenuItem.Text = "Save search criteria..."
             Me.loadCriteriaMenuItem.Text = "Load search criteria..."
             Me.saveRestrictionsMenuItem.Text = "Save restrictions..."
             Me.loadRestrictionsMenuItem.Text = "Load restrictions..."
             Me.exitMenuItem.Text = "E&xit"
-            Me.fileMenu.DropDownItems.AddRange(New ToolStripItem() {Me.buttonLoadResults, Me.buttonSaveResults, Me.buttonExport, New ToolStripSeparator(), Me.saveCriteriaMenuItem, Me.loadCriteriaMenuItem, Me.saveRestrictionsMenuItem, Me.loadRestrictionsMenuItem, New ToolStripSeparator(), Me.exitMenuItem})
-            Me.StopSearchButtonMS_toolstrip.Text = "&Search"
-            Me.PauseSearchButtonMS_toolstrip.Text = " Pause"
-            Me.PauseSearchButtonMS_toolstrip.ImageIndex = 26
-            Me.PauseSearchButtonMS_toolstrip.Visible = False
-            Me.buttonResultResultMenu.Text = "&Results"
+            Me.fileMenu.DropDownItems.AddRange(New ToolStripItem() {Me.loadResultsMenuItem, Me.saveResultsMenuItem, Me.exportResultsMenuItem, New ToolStripSeparator(), Me.saveCriteriaMenuItem, Me.loadCriteriaMenuItem, Me.saveRestrictionsMenuItem, Me.loadRestrictionsMenuItem, New ToolStripSeparator(), Me.exitMenuItem})
+            Me.searchMenuItem.Text = "&Search"
+            Me.pauseMenuItem.Text = " Pause"
+            Me.pauseMenuItem.ImageIndex = 26
+            Me.pauseMenuItem.Visible = False
+            Me.resultsMenu.Text = "&Results"
             Me.openMenuItem.Text = "Open"
             Me.openFolderMenuItem.Text = "Open parent folder"
             Me.openWithMenuItem.Text = "Open with..."
@@ -355,27 +355,27 @@ Namespace ___codefort
             Me.copyPathMenuItem.Text = "Copy full path"
             Me.copyFolderMenuItem.Text = "Copy folder"
             Me.copyMd5MenuItem.Text = "Copy MD5"
-            Me.CopierMenu.Text = "Copy (Explorer)"
+            Me.copyFilesMenuItem.Text = "Copy (Explorer)"
             Me.cutMenuItem.Text = "Cut (Explorer)"
             Me.md5MenuItem.Text = "Calculate MD5"
             Me.renameMenuItem.Text = "Rename"
             Me.deleteMenuItem.Text = "Delete..."
             Me.removeMenuItem.Text = "Remove selection from results"
             Me.exportMenuItem.Text = "Export..."
-            Me.buttonResultResultMenu.DropDownItems.AddRange(New ToolStripItem() {Me.openMenuItem, Me.openFolderMenuItem, Me.openWithMenuItem, New ToolStripSeparator(), Me.copyNameMenuItem, Me.copyPathMenuItem, Me.copyFolderMenuItem, Me.copyMd5MenuItem, Me.CopierMenu, Me.cutMenuItem, New ToolStripSeparator(), Me.md5MenuItem, Me.renameMenuItem, Me.deleteMenuItem, Me.removeMenuItem, Me.exportMenuItem})
+            Me.resultsMenu.DropDownItems.AddRange(New ToolStripItem() {Me.openMenuItem, Me.openFolderMenuItem, Me.openWithMenuItem, New ToolStripSeparator(), Me.copyNameMenuItem, Me.copyPathMenuItem, Me.copyFolderMenuItem, Me.copyMd5MenuItem, Me.copyFilesMenuItem, Me.cutMenuItem, New ToolStripSeparator(), Me.md5MenuItem, Me.renameMenuItem, Me.deleteMenuItem, Me.removeMenuItem, Me.exportMenuItem})
             Me.viewMenu.Text = "&View"
-            Me.toolstripFillSpace.Text = "Folder column fills free space"
-            Me.toolstripFillSpace.CheckOnClick = True
+            Me.fillFreeSpaceMenuItem.Text = "Folder column fills free space"
+            Me.fillFreeSpaceMenuItem.CheckOnClick = True
             Me.sizeFormatMenu.Text = "Size format"
-            Me.sizeCombo.Text = "Automatic"
-            Me.sizeCombo.Checked = True
-            Me.byteCombo.Text = "Bytes"
-            Me.kbCombo.Text = "KB"
-            Me.mbCombo.Text = "MB"
-            Me.gbCombo.Text = "GB"
-            Me.sizeFormatMenu.DropDownItems.AddRange(New ToolStripItem() {Me.sizeCombo, Me.byteCombo, Me.kbCombo, Me.mbCombo, Me.gbCombo})
+            Me.sizeAutoMenuItem.Text = "Automatic"
+            Me.sizeAutoMenuItem.Checked = True
+            Me.sizeBytesMenuItem.Text = "Bytes"
+            Me.sizeKbMenuItem.Text = "KB"
+            Me.sizeMbMenuItem.Text = "MB"
+            Me.sizeGbMenuItem.Text = "GB"
+            Me.sizeFormatMenu.DropDownItems.AddRange(New ToolStripItem() {Me.sizeAutoMenuItem, Me.sizeBytesMenuItem, Me.sizeKbMenuItem, Me.sizeMbMenuItem, Me.sizeGbMenuItem})
             Me.chartsMenuItem.Text = "Charts..."
-            Me.viewMenu.DropDownItems.AddRange(New ToolStripItem() {Me.toolstripFillSpace, Me.sizeFormatMenu, Me.chartsMenuItem})
+            Me.viewMenu.DropDownItems.AddRange(New ToolStripItem() {Me.fillFreeSpaceMenuItem, Me.sizeFormatMenu, Me.chartsMenuItem})
             Me.toolsMenu.Text = "&Tools"
             Me.registerMenuItem.Text = "Register ""Search with CSearcher"" in Explorer"
             Me.unregisterMenuItem.Text = "Unregister ""Search with CSearcher"""
@@ -384,15 +384,15 @@ Namespace ___codefort
             Me.commandLineMenuItem.Text = "Command line usage"
             Me.updatesMenuItem.Text = "Check for updates"
             Me.helpMenu.DropDownItems.AddRange(New ToolStripItem() {Me.commandLineMenuItem, Me.updatesMenuItem})
-            Me.mainMenu.Items.AddRange(New ToolStripItem() {Me.fileMenu, Me.StopSearchButtonMS_toolstrip, Me.PauseSearchButtonMS_toolstrip, Me.buttonResultResultMenu, Me.viewMenu, Me.toolsMenu, Me.helpMenu})
+            Me.mainMenu.Items.AddRange(New ToolStripItem() {Me.fileMenu, Me.searchMenuItem, Me.pauseMenuItem, Me.resultsMenu, Me.viewMenu, Me.toolsMenu, Me.helpMenu})
             Me.mainMenu.Dock = DockStyle.Top
             '
-            'FolderBrowserDialogUtilitiesMenu
+            'folderListMenu
             '
             Me.addFolderMenuItem.Text = "Add folder..."
             Me.removeFolderMenuItem.Text = "Remove selected"
             Me.clearFoldersMenuItem.Text = "Clear"
-            Me.FolderBrowserDialogUtilitiesMenu.Items.AddRange(New ToolStripItem() {Me.addFolderMenuItem, Me.removeFolderMenuItem, Me.clearFoldersMenuItem})
+            Me.folderListMenu.Items.AddRange(New ToolStripItem() {Me.addFolderMenuItem, Me.removeFolderMenuItem, Me.clearFoldersMenuItem})
             '
             'panelTop: folders and name pattern
             '
@@ -400,31 +400,31 @@ Namespace ___codefort
             Me.panelTop.Height = 160
             Me.labelFolders.Text = "Search in folders:"
             Me.labelFolders.SetBounds(8, 4, 200, 16)
-            Me.FolderBrowserDialog.SetBounds(8, 22, 420, 95)
-            Me.FolderBrowserDialog.SelectionMode = SelectionMode.MultiExtended
-            Me.FolderBrowserDialog.AllowDrop = True
-            Me.FolderBrowserDialog.IntegralHeight = False
-            Me.FolderBrowserDialog.ContextMenuStrip = Me.FolderBrowserDialogUtilitiesMenu
-            Me.FolderOptionsControl.SetBounds(432, 20, 95, 100)
-            Me.FolderOptionsControl.FlowDirection = FlowDirection.TopDown
+            Me.folderList.SetBounds(8, 22, 420, 95)
+            Me.folderList.SelectionMode = SelectionMode.MultiExtended
+            Me.folderList.AllowDrop = True
+            Me.folderList.IntegralHeight = False
+            Me.folderList.ContextMenuStrip = Me.folderListMenu
+            Me.folderButtonsPanel.SetBounds(432, 20, 95, 100)
+            Me.folderButtonsPanel.FlowDirection = FlowDirection.TopDown
             Me.buttonAddFolder.Text = "Add..."
             Me.buttonRemoveFolder.Text = "Remove"
             Me.buttonClearFolders.Text = "Clear"
-            Me.FolderOptionsControl.Controls.AddRange(New Control() {Me.buttonAddFolder, Me.buttonRemoveFolder, Me.buttonClearFolders})
-            Me.tbLastSearchDirs.SetBounds(8, 122, 520, 21)
+            Me.folderButtonsPanel.Controls.AddRange(New Control() {Me.buttonAddFolder, Me.buttonRemoveFolder, Me.buttonClearFolders})
+            Me.lastSearchDirsComboBox.SetBounds(8, 122, 520, 21)
             Me.IncludeSubDirsCheckbox.Text = "Include subfolders"
             Me.IncludeSubDirsCheckbox.Checked = True
             Me.IncludeSubDirsCheckbox.SetBounds(540, 50, 130, 20)
             Me.labelPattern.Text = "Name pattern (split with |):"
             Me.labelPattern.SetBounds(540, 4, 240, 16)
             Me.SearchPatternComboBox.SetBounds(540, 22, 250, 21)
-            Me.PatternOptionControl2.Text = "Mode:"
-            Me.PatternOptionControl2.SetBounds(795, 4, 90, 16)
+            Me.labelMode.Text = "Mode:"
+            Me.labelMode.SetBounds(795, 4, 90, 16)
             Me.ComboBoxExtendedSearchPatternMode.DropDownStyle = ComboBoxStyle.DropDownList
             Me.ComboBoxExtendedSearchPatternMode.Items.AddRange(New Object() {"Wildcard", "Exact", "Regex"})
             Me.ComboBoxExtendedSearchPatternMode.SetBounds(795, 22, 90, 21)
-            Me.PatternOptionControl1.Text = "Regex..."
-            Me.PatternOptionControl1.SetBounds(890, 21, 75, 23)
+            Me.buttonRegexPattern.Text = "Regex..."
+            Me.buttonRegexPattern.SetBounds(890, 21, 75, 23)
             Me.m_CheckBoxShowFiles.Text = "Files"
             Me.m_CheckBoxShowFiles.Checked = True
             Me.m_CheckBoxShowFiles.SetBounds(680, 50, 60, 20)
@@ -436,22 +436,22 @@ Namespace ___codefort
             Me.StopButton.Text = "Stop"
             Me.StopButton.Enabled = False
             Me.StopButton.SetBounds(645, 80, 100, 30)
-            Me.olvColumnHeaderDate.Text = "Filters"
-            Me.olvColumnHeaderDate.ImageList = Me.resultsListViewImageList
-            Me.olvColumnHeaderDate.ImageIndex = 38
-            Me.olvColumnHeaderDate.TextImageRelation = TextImageRelation.ImageBeforeText
-            Me.olvColumnHeaderDate.SetBounds(750, 80, 100, 30)
-            Me.olvColumnHeader2Date.Text = "Excludes"
-            Me.olvColumnHeader2Date.ImageList = Me.resultsListViewImageList
-            Me.olvColumnHeader2Date.ImageIndex = 38
-            Me.olvColumnHeader2Date.TextImageRelation = TextImageRelation.ImageBeforeText
-            Me.olvColumnHeader2Date.SetBounds(855, 80, 100, 30)
-            Me.panelTop.Controls.AddRange(New Control() {Me.labelFolders, Me.FolderBrowserDialog, Me.FolderOptionsControl, Me.tbLastSearchDirs, Me.IncludeSubDirsCheckbox, Me.labelPattern, Me.SearchPatternComboBox, Me.PatternOptionControl2, Me.ComboBoxExtendedSearchPatternMode, Me.PatternOptionControl1, Me.m_CheckBoxShowFiles, Me.m_CheckBoxShowDir, Me.PlayPauseSearchButton, Me.StopButton, Me.olvColumnHeaderDate, Me.olvColumnHeader2Date})
+            Me.buttonToggleSearchOptions.Text = "Filters"
+            Me.buttonToggleSearchOptions.ImageList = Me.resultsListViewImageList
+            Me.buttonToggleSearchOptions.ImageIndex = 38
+            Me.buttonToggleSearchOptions.TextImageRelation = TextImageRelation.ImageBeforeText
+            Me.buttonToggleSearchOptions.SetBounds(750, 80, 100, 30)
+            Me.buttonToggleExcludeOptions.Text = "Excludes"
+            Me.buttonToggleExcludeOptions.ImageList = Me.resultsListViewImageList
+            Me.buttonToggleExcludeOptions.ImageIndex = 38
+            Me.buttonToggleExcludeOptions.TextImageRelation = TextImageRelation.ImageBeforeText
+            Me.buttonToggleExcludeOptions.SetBounds(855, 80, 100, 30)
+            Me.panelTop.Controls.AddRange(New Control() {Me.labelFolders, Me.folderList, Me.folderButtonsPanel, Me.lastSearchDirsComboBox, Me.IncludeSubDirsCheckbox, Me.labelPattern, Me.SearchPatternComboBox, Me.labelMode, Me.ComboBoxExtendedSearchPatternMode, Me.buttonRegexPattern, Me.m_CheckBoxShowFiles, Me.m_CheckBoxShowDir, Me.PlayPauseSearchButton, Me.StopButton, Me.buttonToggleSearchOptions, Me.buttonToggleExcludeOptions})
             '
-            'panelInfoOutput: the filter and option tabs (128 pixels, folded by TogglePanel)
+            'panelSearchOptions: the filter and option tabs (128 pixels, folded by TogglePanel)
             '
-            Me.panelInfoOutput.Dock = DockStyle.Top
-            Me.panelInfoOutput.Height = 128
+            Me.panelSearchOptions.Dock = DockStyle.Top
+            Me.panelSearchOptions.Height = 128
             Me.SearchAdvancedTabControl.Dock = DockStyle.Fill
             Me.SearchAdvancedTabControl.ImageList = Me.resultsListViewImageList
             Me.datesTab.Text = "Dates"
@@ -462,9 +462,9 @@ Namespace ___codefort
             Me.optionsTab.Text = "Options"
             Me.SearchAdvancedTabControl.TabPages.AddRange(New TabPage() {Me.datesTab, Me.SizeFilterTab, Me.ContentFilterTab, Me.optionsTab})
             Dim dateRows As Control()() = {
-                New Control() {Me.SearchOptionControl2, Me.NewerThanCheckBox, Me.NewerThanDate, Me.OlderThanCheckBox, Me.OlderThanDate},
-                New Control() {Me.SearchOptionControl3, Me.newerthanCreatedCheckBox, Me.newerthanCreatedDate, Me.olderthanCreatedCheckBox, Me.olderthanCreatedDate},
-                New Control() {Me.SearchOptionControl4, Me.newerthanAccessedCheckBox, Me.newerthanAccessedDate, Me.olderthanAccessedCheckBox, Me.olderthanAccessedDate}}
+                New Control() {Me.labelModified, Me.NewerThanCheckBox, Me.NewerThanDate, Me.OlderThanCheckBox, Me.OlderThanDate},
+                New Control() {Me.labelCreated, Me.newerthanCreatedCheckBox, Me.newerthanCreatedDate, Me.olderthanCreatedCheckBox, Me.olderthanCreatedDate},
+                New Control() {Me.labelAccessed, Me.newerthanAccessedCheckBox, Me.newerthanAccessedDate, Me.olderthanAccessedCheckBox, Me.olderthanAccessedDate}}
             Dim rowNames As String() = {"Modified:", "Created:", "Accessed:"}
             For row As Integer = 0 To 2
                 Dim y As Integer = 8 + row * 28
@@ -483,49 +483,49 @@ Namespace ___codefort
             Dim units As Object() = {"bytes", "KB", "MB", "GB", "TB"}
             Me.LargerThanCheckBox.Text = "Larger than"
             Me.LargerThanCheckBox.SetBounds(8, 9, 100, 20)
-            Me.TextBox2.SetBounds(110, 8, 90, 20)
-            Me.TextBox2.Enabled = False
-            Me.ComboBox2.DropDownStyle = ComboBoxStyle.DropDownList
-            Me.ComboBox2.Items.AddRange(units)
-            Me.ComboBox2.SetBounds(205, 8, 70, 21)
-            Me.ComboBox2.Enabled = False
+            Me.largerThanTextBox.SetBounds(110, 8, 90, 20)
+            Me.largerThanTextBox.Enabled = False
+            Me.largerThanUnitComboBox.DropDownStyle = ComboBoxStyle.DropDownList
+            Me.largerThanUnitComboBox.Items.AddRange(units)
+            Me.largerThanUnitComboBox.SetBounds(205, 8, 70, 21)
+            Me.largerThanUnitComboBox.Enabled = False
             Me.SmallerCheckBox.Text = "Smaller than"
             Me.SmallerCheckBox.SetBounds(8, 39, 100, 20)
-            Me.TextBox3.SetBounds(110, 38, 90, 20)
-            Me.TextBox3.Enabled = False
-            Me.ComboBox1.DropDownStyle = ComboBoxStyle.DropDownList
-            Me.ComboBox1.Items.AddRange(units)
-            Me.ComboBox1.SetBounds(205, 38, 70, 21)
-            Me.ComboBox1.Enabled = False
-            Me.SizeFilterTab.Controls.AddRange(New Control() {Me.LargerThanCheckBox, Me.TextBox2, Me.ComboBox2, Me.SmallerCheckBox, Me.TextBox3, Me.ComboBox1})
+            Me.smallerThanTextBox.SetBounds(110, 38, 90, 20)
+            Me.smallerThanTextBox.Enabled = False
+            Me.smallerThanUnitComboBox.DropDownStyle = ComboBoxStyle.DropDownList
+            Me.smallerThanUnitComboBox.Items.AddRange(units)
+            Me.smallerThanUnitComboBox.SetBounds(205, 38, 70, 21)
+            Me.smallerThanUnitComboBox.Enabled = False
+            Me.SizeFilterTab.Controls.AddRange(New Control() {Me.LargerThanCheckBox, Me.largerThanTextBox, Me.largerThanUnitComboBox, Me.SmallerCheckBox, Me.smallerThanTextBox, Me.smallerThanUnitComboBox})
             Me.ContainsCheckBox.Text = "Containing text"
             Me.ContainsCheckBox.SetBounds(8, 9, 120, 20)
-            Me.TextBox1.SetBounds(130, 8, 250, 20)
+            Me.containingTextBox.SetBounds(130, 8, 250, 20)
             Me.asciiPanel.SetBounds(385, 6, 170, 24)
-            Me.MyAsciiCheckBox.Text = "ASCII"
-            Me.MyAsciiCheckBox.SetBounds(0, 2, 70, 20)
-            Me.MyUnicodeCheckBox.Text = "Unicode"
-            Me.MyUnicodeCheckBox.SetBounds(75, 2, 80, 20)
-            Me.asciiPanel.Controls.AddRange(New Control() {Me.MyAsciiCheckBox, Me.MyUnicodeCheckBox})
-            Me.uCase.Text = "Match case"
-            Me.uCase.SetBounds(560, 9, 100, 20)
+            Me.asciiRadio.Text = "ASCII"
+            Me.asciiRadio.SetBounds(0, 2, 70, 20)
+            Me.unicodeRadio.Text = "Unicode"
+            Me.unicodeRadio.SetBounds(75, 2, 80, 20)
+            Me.asciiPanel.Controls.AddRange(New Control() {Me.asciiRadio, Me.unicodeRadio})
+            Me.matchCaseCheckBox.Text = "Match case"
+            Me.matchCaseCheckBox.SetBounds(560, 9, 100, 20)
             Me.notContainsCheckBox.Text = "Not containing"
             Me.notContainsCheckBox.SetBounds(8, 39, 120, 20)
-            Me.notTextBox1.SetBounds(130, 38, 250, 20)
+            Me.notContainingTextBox.SetBounds(130, 38, 250, 20)
             Me.notAsciiPanel.SetBounds(385, 36, 170, 24)
-            Me.notAsciiCheckBox.Text = "ASCII"
-            Me.notAsciiCheckBox.SetBounds(0, 2, 70, 20)
-            Me.notUnicodeCheckBox.Text = "Unicode"
-            Me.notUnicodeCheckBox.SetBounds(75, 2, 80, 20)
-            Me.notAsciiPanel.Controls.AddRange(New Control() {Me.notAsciiCheckBox, Me.notUnicodeCheckBox})
-            Me.uCaseNot.Text = "Match case"
-            Me.uCaseNot.SetBounds(560, 39, 100, 20)
-            For Each input As Control In New Control() {Me.TextBox1, Me.MyAsciiCheckBox, Me.MyUnicodeCheckBox, Me.uCase, Me.notTextBox1, Me.notAsciiCheckBox, Me.notUnicodeCheckBox, Me.uCaseNot}
+            Me.notAsciiRadio.Text = "ASCII"
+            Me.notAsciiRadio.SetBounds(0, 2, 70, 20)
+            Me.notUnicodeRadio.Text = "Unicode"
+            Me.notUnicodeRadio.SetBounds(75, 2, 80, 20)
+            Me.notAsciiPanel.Controls.AddRange(New Control() {Me.notAsciiRadio, Me.notUnicodeRadio})
+            Me.notMatchCaseCheckBox.Text = "Match case"
+            Me.notMatchCaseCheckBox.SetBounds(560, 39, 100, 20)
+            For Each input As Control In New Control() {Me.containingTextBox, Me.asciiRadio, Me.unicodeRadio, Me.matchCaseCheckBox, Me.notContainingTextBox, Me.notAsciiRadio, Me.notUnicodeRadio, Me.notMatchCaseCheckBox}
                 input.Enabled = False
             Next
-            Me.ContentFilterTab.Controls.AddRange(New Control() {Me.ContainsCheckBox, Me.TextBox1, Me.asciiPanel, Me.uCase, Me.notContainsCheckBox, Me.notTextBox1, Me.notAsciiPanel, Me.uCaseNot})
-            Me.SearchOptionControl1.Text = "Limits:"
-            Me.SearchOptionControl1.SetBounds(8, 11, 50, 16)
+            Me.ContentFilterTab.Controls.AddRange(New Control() {Me.ContainsCheckBox, Me.containingTextBox, Me.asciiPanel, Me.matchCaseCheckBox, Me.notContainsCheckBox, Me.notContainingTextBox, Me.notAsciiPanel, Me.notMatchCaseCheckBox})
+            Me.labelLimits.Text = "Limits:"
+            Me.labelLimits.SetBounds(8, 11, 50, 16)
             Me.MaxResultsInput.Location = New Point(60, 8)
             Me.MaxDepthInput.Location = New Point(300, 8)
             Me.NoSaveOptionsCheckBox.Text = "Don't save the options when searching"
@@ -534,18 +534,18 @@ Namespace ___codefort
             Me.noErrorCheckBox.SetBounds(280, 38, 160, 20)
             Me.alwaysOnTopCheckBox.Text = "Always on top"
             Me.alwaysOnTopCheckBox.SetBounds(450, 38, 130, 20)
-            Me.AlwaysShowCachedResultsCheckbox.Text = "Fold the option panels when a search starts"
-            Me.AlwaysShowCachedResultsCheckbox.SetBounds(8, 62, 300, 20)
-            Me.optionsTab.Controls.AddRange(New Control() {Me.SearchOptionControl1, Me.MaxResultsInput, Me.MaxDepthInput, Me.NoSaveOptionsCheckBox, Me.noErrorCheckBox, Me.alwaysOnTopCheckBox, Me.AlwaysShowCachedResultsCheckbox})
-            Me.panelInfoOutput.Controls.Add(Me.SearchAdvancedTabControl)
+            Me.foldPanelsCheckBox.Text = "Fold the option panels when a search starts"
+            Me.foldPanelsCheckBox.SetBounds(8, 62, 300, 20)
+            Me.optionsTab.Controls.AddRange(New Control() {Me.labelLimits, Me.MaxResultsInput, Me.MaxDepthInput, Me.NoSaveOptionsCheckBox, Me.noErrorCheckBox, Me.alwaysOnTopCheckBox, Me.foldPanelsCheckBox})
+            Me.panelSearchOptions.Controls.Add(Me.SearchAdvancedTabControl)
             '
             'panelExcludeOptions: exclude patterns (64 pixels, folded by SortPathsCachedByDateDesc)
             '
             Me.panelExcludeOptions.Dock = DockStyle.Top
             Me.panelExcludeOptions.Height = 64
             Dim excludeRows As Control()() = {
-                New Control() {Me.ExcludeFilesCheckbox, Me.ExcludeFilesComboBox, Me.ComboBoxExcludeNamePatternMode, Me.AddFilesToExcludeList},
-                New Control() {Me.ExcludeFoldersCheckbox, Me.ExcludeFoldersComboBox, Me.ComboBoxExcludeSubFolderPatternMode, Me.addFoldersToExcludeList}}
+                New Control() {Me.ExcludeFilesCheckbox, Me.ExcludeFilesComboBox, Me.ComboBoxExcludeNamePatternMode, Me.buttonRegexExcludeFiles},
+                New Control() {Me.ExcludeFoldersCheckbox, Me.ExcludeFoldersComboBox, Me.ComboBoxExcludeSubFolderPatternMode, Me.buttonRegexExcludeFolders}}
             Dim excludeNames As String() = {"Exclude files:", "Exclude subfolders:"}
             For row As Integer = 0 To 1
                 Dim y As Integer = 6 + row * 28
@@ -571,12 +571,12 @@ Namespace ___codefort
             Me.groupboxResults.Anchor = AnchorStyles.Top Or AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right
             Me.labelName.Text = "Name:"
             Me.labelName.SetBounds(6, 19, 42, 16)
-            Me.searchNameLike.SetBounds(50, 16, 130, 20)
+            Me.nameFilterTextBox.SetBounds(50, 16, 130, 20)
             Me.clearNameButton.Text = "x"
             Me.clearNameButton.SetBounds(182, 15, 22, 22)
             Me.labelExt.Text = "Ext:"
             Me.labelExt.SetBounds(210, 19, 30, 16)
-            Me.searchNameNotLike.SetBounds(240, 16, 70, 20)
+            Me.extensionFilterTextBox.SetBounds(240, 16, 70, 20)
             Me.labelFolder.Text = "Folder:"
             Me.labelFolder.SetBounds(318, 19, 45, 16)
             Me.pathFilter.SetBounds(365, 16, 150, 20)
@@ -590,10 +590,10 @@ Namespace ___codefort
             Me._excludeFiles.SetBounds(748, 17, 80, 20)
             Me._excludeFolders.Text = "Hide folders"
             Me._excludeFolders.SetBounds(830, 17, 95, 20)
-            Me.buttonResultListMenu.Text = "Filtered"
-            Me.buttonResultListMenu.ForeColor = Color.DarkRed
-            Me.buttonResultListMenu.Visible = False
-            Me.buttonResultListMenu.SetBounds(928, 19, 60, 16)
+            Me.labelFiltered.Text = "Filtered"
+            Me.labelFiltered.ForeColor = Color.DarkRed
+            Me.labelFiltered.Visible = False
+            Me.labelFiltered.SetBounds(928, 19, 60, 16)
             Dim columns As OLVColumn() = {Me._nameColumn, Me.columnPath, Me.columnExt, Me.columnSize, Me.columnModified, Me.columnCreated, Me.columnAccessed, Me.columnMD5}
             Dim columnTitles As String() = {"Name", "Folder", "Ext", "Size", "Modified", "Created", "Accessed", "MD5"}
             Dim columnAspects As String() = {"Name", "Folder", "Ext", "Size", "DateModified", "DateCreated", "DateAccessed", "MD5"}
@@ -611,15 +611,15 @@ Namespace ___codefort
             Me.olvSearchResults.View = View.Details
             Me.olvSearchResults.FullRowSelect = True
             Me.olvSearchResults.HideSelection = False
-            Me.groupboxResults.Controls.AddRange(New Control() {Me.labelName, Me.searchNameLike, Me.clearNameButton, Me.labelExt, Me.searchNameNotLike, Me.labelFolder, Me.pathFilter, Me.clearFolderButton, Me._duplicateNameCheck, Me._duplicateHashCheck, Me._excludeFiles, Me._excludeFolders, Me.buttonResultListMenu, Me.olvSearchResults})
+            Me.groupboxResults.Controls.AddRange(New Control() {Me.labelName, Me.nameFilterTextBox, Me.clearNameButton, Me.labelExt, Me.extensionFilterTextBox, Me.labelFolder, Me.pathFilter, Me.clearFolderButton, Me._duplicateNameCheck, Me._duplicateHashCheck, Me._excludeFiles, Me._excludeFolders, Me.labelFiltered, Me.olvSearchResults})
             '
             'statusPanel
             '
             Me.statusPanel.Dock = DockStyle.Bottom
             Me.statusPanel.Height = 26
             Me.pbProgressBar.SetBounds(4, 3, 320, 20)
-            Me.labelListViewFilter.SetBounds(332, 6, 600, 16)
-            Me.statusPanel.Controls.AddRange(New Control() {Me.pbProgressBar, Me.labelListViewFilter})
+            Me.labelStatus.SetBounds(332, 6, 600, 16)
+            Me.statusPanel.Controls.AddRange(New Control() {Me.pbProgressBar, Me.labelStatus})
             '
             'MainForm
             '
@@ -630,25 +630,25 @@ Namespace ___codefort
             Me.MainMenuStrip = Me.mainMenu
             Me.Controls.Add(Me.groupboxResults)
             Me.Controls.Add(Me.panelExcludeOptions)
-            Me.Controls.Add(Me.panelInfoOutput)
+            Me.Controls.Add(Me.panelSearchOptions)
             Me.Controls.Add(Me.panelTop)
             Me.Controls.Add(Me.statusPanel)
             Me.Controls.Add(Me.mainMenu)
             '
             'event handlers
             '
-            AddHandler Me.buttonLoadResults.Click, AddressOf Me.ReadResultsFromFile
-            AddHandler Me.buttonSaveResults.Click, AddressOf Me.SaveResultsToFile
-            AddHandler Me.buttonExport.Click, AddressOf Me.OnExportClick
+            AddHandler Me.loadResultsMenuItem.Click, AddressOf Me.ReadResultsFromFile
+            AddHandler Me.saveResultsMenuItem.Click, AddressOf Me.SaveResultsToFile
+            AddHandler Me.exportResultsMenuItem.Click, AddressOf Me.OnExportClick
             AddHandler Me.exportMenuItem.Click, AddressOf Me.OnExportClick
             AddHandler Me.saveCriteriaMenuItem.Click, AddressOf Me.OnSaveCriteriaClick
             AddHandler Me.loadCriteriaMenuItem.Click, AddressOf Me.OnLoadCriteriaClick
             AddHandler Me.saveRestrictionsMenuItem.Click, AddressOf Me.OnSaveRestrictionsClick
             AddHandler Me.loadRestrictionsMenuItem.Click, AddressOf Me.OnLoadRestrictionsClick
             AddHandler Me.exitMenuItem.Click, AddressOf Me.OnExitClick
-            AddHandler Me.StopSearchButtonMS_toolstrip.Click, AddressOf Me.OnStartSearchClick
-            AddHandler Me.PauseSearchButtonMS_toolstrip.Click, AddressOf Me.OnPauseSearchClick
-            AddHandler Me.buttonResultResultMenu.DropDown.Opening, AddressOf Me.OnResultsMenuOpening
+            AddHandler Me.searchMenuItem.Click, AddressOf Me.OnStartSearchClick
+            AddHandler Me.pauseMenuItem.Click, AddressOf Me.OnPauseSearchClick
+            AddHandler Me.resultsMenu.DropDown.Opening, AddressOf Me.OnResultsMenuOpening
             AddHandler Me.openMenuItem.Click, AddressOf Me.OnOpenClick
             AddHandler Me.openFolderMenuItem.Click, AddressOf Me.OpenParentFolder
             AddHandler Me.openWithMenuItem.Click, AddressOf Me.buttonLastOpenWith_Click
@@ -656,13 +656,13 @@ Namespace ___codefort
             AddHandler Me.copyPathMenuItem.Click, AddressOf Me.buttonCopyFullPath_Click
             AddHandler Me.copyFolderMenuItem.Click, AddressOf Me.buttonCopyFolder_Click
             AddHandler Me.copyMd5MenuItem.Click, AddressOf Me.buttonCopyMD5_Click
-            AddHandler Me.CopierMenu.Click, AddressOf Me.OnCopyPathsClick
+            AddHandler Me.copyFilesMenuItem.Click, AddressOf Me.OnCopyPathsClick
             AddHandler Me.cutMenuItem.Click, AddressOf Me.OnCopyFilesClick
             AddHandler Me.md5MenuItem.Click, AddressOf Me.buttonCalculateMD5_Click
             AddHandler Me.renameMenuItem.Click, AddressOf Me.buttonLastRename_Click
             AddHandler Me.deleteMenuItem.Click, AddressOf Me.OnRemoveResultsClick
             AddHandler Me.removeMenuItem.Click, AddressOf Me.buttonRemoveNotSelected_Click
-            AddHandler Me.toolstripFillSpace.CheckedChanged, AddressOf Me.OnFillFreeSpaceChanged
+            AddHandler Me.fillFreeSpaceMenuItem.CheckedChanged, AddressOf Me.OnFillFreeSpaceChanged
             For Each item As ToolStripMenuItem In Me.sizeFormatMenu.DropDownItems
                 AddHandler item.Click, AddressOf Me.OnSizeFormatClick
             Next
@@ -677,22 +677,22 @@ Namespace ___codefort
             AddHandler Me.buttonAddFolder.Click, AddressOf Me.OnAddFolderClick
             AddHandler Me.buttonRemoveFolder.Click, AddressOf Me.OnRemoveFolderClick
             AddHandler Me.buttonClearFolders.Click, AddressOf Me.ClearRecentItems
-            AddHandler Me.FolderBrowserDialog.KeyDown, AddressOf Me.HandleComboKeyDown
-            AddHandler Me.FolderBrowserDialog.DragEnter, AddressOf Me.OnFolderDragEnter
-            AddHandler Me.FolderBrowserDialog.DragDrop, AddressOf Me.OnFolderDragDrop
-            AddHandler Me.tbLastSearchDirs.SelectionChangeCommitted, AddressOf Me.OnFolderSetPicked
-            For Each combo As ComboBox In New ComboBox() {Me.tbLastSearchDirs, Me.SearchPatternComboBox, Me.ExcludeFilesComboBox, Me.ExcludeFoldersComboBox}
+            AddHandler Me.folderList.KeyDown, AddressOf Me.HandleComboKeyDown
+            AddHandler Me.folderList.DragEnter, AddressOf Me.OnFolderDragEnter
+            AddHandler Me.folderList.DragDrop, AddressOf Me.OnFolderDragDrop
+            AddHandler Me.lastSearchDirsComboBox.SelectionChangeCommitted, AddressOf Me.OnFolderSetPicked
+            For Each combo As ComboBox In New ComboBox() {Me.lastSearchDirsComboBox, Me.SearchPatternComboBox, Me.ExcludeFilesComboBox, Me.ExcludeFoldersComboBox}
                 AddHandler combo.KeyDown, AddressOf Me.HandleComboKeyDown
             Next
-            AddHandler Me.PatternOptionControl1.Click, AddressOf Me.OnRegexHelperClick
-            AddHandler Me.AddFilesToExcludeList.Click, AddressOf Me.OnRegexHelperClick
-            AddHandler Me.addFoldersToExcludeList.Click, AddressOf Me.OnRegexHelperClick
+            AddHandler Me.buttonRegexPattern.Click, AddressOf Me.OnRegexHelperClick
+            AddHandler Me.buttonRegexExcludeFiles.Click, AddressOf Me.OnRegexHelperClick
+            AddHandler Me.buttonRegexExcludeFolders.Click, AddressOf Me.OnRegexHelperClick
             AddHandler Me.m_CheckBoxShowFiles.CheckedChanged, AddressOf Me.EnsureFirstOptionChecked
             AddHandler Me.m_CheckBoxShowDir.CheckedChanged, AddressOf Me.EnsureSecondOptionChecked
             AddHandler Me.PlayPauseSearchButton.Click, AddressOf Me.OnStartSearchClick
             AddHandler Me.StopButton.Click, AddressOf Me.OnCancelSearchClick
-            AddHandler Me.olvColumnHeaderDate.Click, AddressOf Me.TogglePanel
-            AddHandler Me.olvColumnHeader2Date.Click, AddressOf Me.SortPathsCachedByDateDesc
+            AddHandler Me.buttonToggleSearchOptions.Click, AddressOf Me.TogglePanel
+            AddHandler Me.buttonToggleExcludeOptions.Click, AddressOf Me.SortPathsCachedByDateDesc
             For Each check As CheckBox In New CheckBox() {Me.NewerThanCheckBox, Me.OlderThanCheckBox, Me.newerthanCreatedCheckBox, Me.olderthanCreatedCheckBox, Me.newerthanAccessedCheckBox, Me.olderthanAccessedCheckBox, Me.ExcludeFilesCheckbox, Me.ExcludeFoldersCheckbox}
                 AddHandler check.CheckedChanged, AddressOf Me.OnOptionCheckChanged
             Next
@@ -701,7 +701,7 @@ Namespace ___codefort
             AddHandler Me.ContainsCheckBox.CheckedChanged, AddressOf Me.OnContainingTextCheckChanged
             AddHandler Me.notContainsCheckBox.CheckedChanged, AddressOf Me.OnNotContainingTextCheckChanged
             AddHandler Me.alwaysOnTopCheckBox.CheckedChanged, AddressOf Me.OnAlwaysOnTopChanged
-            For Each filterBox As TextBox In New TextBox() {Me.searchNameLike, Me.searchNameNotLike, Me.pathFilter}
+            For Each filterBox As TextBox In New TextBox() {Me.nameFilterTextBox, Me.extensionFilterTextBox, Me.pathFilter}
                 AddHandler filterBox.TextChanged, AddressOf Me.ApplyResultFilter
             Next
             For Each check As CheckBox In New CheckBox() {Me._duplicateNameCheck, Me._duplicateHashCheck, Me._excludeFiles, Me._excludeFolders}

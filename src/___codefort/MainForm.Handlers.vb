@@ -12,8 +12,8 @@ Namespace ___codefort
         ' Search. The disabled Search button is what OnBeforeSorting and OnColumnClick check.
         ShellNative.SetProgressState(Handle, ShellNative.ShellFlags.Indeterminate)
         ComboBoxExtendedSearchPatternMode.Enabled = False
-        PatternOptionControl1.Enabled = False
-        PatternOptionControl2.Enabled = False
+        buttonRegexPattern.Enabled = False
+        labelMode.Enabled = False
         pbProgressBar.Style = ProgressBarStyle.Marquee
         pbProgressBar.Text = ("Searching...")
         pbProgressBar.ProgressColor = Color.DimGray
@@ -25,26 +25,26 @@ Namespace ___codefort
         _duplicateHashCheck.Enabled = False
         _excludeFiles.Enabled = False
         _excludeFolders.Enabled = False
-        tbLastSearchDirs.Enabled = False
-        SearchOptionControl1.Enabled = False
-        SearchOptionControl2.Enabled = False
-        SearchOptionControl3.Enabled = False
-        SearchOptionControl4.Enabled = False
-        StopSearchButtonMS_toolstrip.Enabled = False
-        FolderBrowserDialogUtilitiesMenu.Enabled = False
-        FolderBrowserDialog.Enabled = False
-        FolderOptionsControl.Enabled = False
+        lastSearchDirsComboBox.Enabled = False
+        labelLimits.Enabled = False
+        labelModified.Enabled = False
+        labelCreated.Enabled = False
+        labelAccessed.Enabled = False
+        searchMenuItem.Enabled = False
+        folderListMenu.Enabled = False
+        folderList.Enabled = False
+        folderButtonsPanel.Enabled = False
         IncludeSubDirsCheckbox.Enabled = False
         SearchPatternComboBox.Enabled = False
         NewerThanCheckBox.Enabled = False
         NewerThanDate.Enabled = False
         ExcludeFilesCheckbox.Enabled = False
         ExcludeFilesComboBox.Enabled = False
-        AddFilesToExcludeList.Enabled = False
+        buttonRegexExcludeFiles.Enabled = False
         ComboBoxExcludeNamePatternMode.Enabled = False
         ExcludeFoldersCheckbox.Enabled = False
         ExcludeFoldersComboBox.Enabled = False
-        addFoldersToExcludeList.Enabled = False
+        buttonRegexExcludeFolders.Enabled = False
         ComboBoxExcludeSubFolderPatternMode.Enabled = False
         OlderThanCheckBox.Enabled = False
         OlderThanDate.Enabled = False
@@ -57,27 +57,27 @@ Namespace ___codefort
         olderthanAccessedCheckBox.Enabled = False
         olderthanAccessedDate.Enabled = False
         ContainsCheckBox.Enabled = False
-        TextBox1.Enabled = False
-        MyAsciiCheckBox.Enabled = False
-        MyUnicodeCheckBox.Enabled = False
-        uCase.Enabled = False
+        containingTextBox.Enabled = False
+        asciiRadio.Enabled = False
+        unicodeRadio.Enabled = False
+        matchCaseCheckBox.Enabled = False
         notContainsCheckBox.Enabled = False
-        notTextBox1.Enabled = False
-        notAsciiCheckBox.Enabled = False
-        notUnicodeCheckBox.Enabled = False
-        uCaseNot.Enabled = False
+        notContainingTextBox.Enabled = False
+        notAsciiRadio.Enabled = False
+        notUnicodeRadio.Enabled = False
+        notMatchCaseCheckBox.Enabled = False
         StopButton.Enabled = True
         PlayPauseSearchButton.Visible = False
         PlayPauseSearchButton.Enabled = False
-        PauseSearchButtonMS_toolstrip.Visible = True
+        pauseMenuItem.Visible = True
         m_CheckBoxShowFiles.Enabled = False
         m_CheckBoxShowDir.Enabled = False
         LargerThanCheckBox.Enabled = False
         SmallerCheckBox.Enabled = False
-        TextBox2.Enabled = False
-        ComboBox2.Enabled = False
-        TextBox3.Enabled = False
-        ComboBox1.Enabled = False
+        largerThanTextBox.Enabled = False
+        largerThanUnitComboBox.Enabled = False
+        smallerThanTextBox.Enabled = False
+        smallerThanUnitComboBox.Enabled = False
       End Sub
 
       Public Shared Function FormatSizeKb(ByVal a As Long) As String
@@ -175,11 +175,11 @@ Namespace ___codefort
 
       Private Sub HandleComboKeyDown(ByVal b As Object, ByVal c As KeyEventArgs)
         ' Enter in the folder combo adds that folder instead of starting a search.
-        If c.KeyCode = Keys.Enter AndAlso Not b Is tbLastSearchDirs Then
+        If c.KeyCode = Keys.Enter AndAlso Not b Is lastSearchDirsComboBox Then
           OnStartSearchClick(Nothing, Nothing)
         End If
 
-        If c.KeyCode = Keys.Enter AndAlso b Is tbLastSearchDirs Then
+        If c.KeyCode = Keys.Enter AndAlso b Is lastSearchDirsComboBox Then
           buttonSetSearchFolder_Click(Nothing, Nothing)
         End If
 
@@ -201,13 +201,13 @@ Namespace ___codefort
           RemoveSelectedEntry(ExcludeFoldersComboBox, Configuration.listLastExcludesFolders)
         End If
         If c.KeyCode = Keys.Delete AndAlso
-            b Is tbLastSearchDirs AndAlso
-           tbLastSearchDirs.DroppedDown AndAlso
-           tbLastSearchDirs.SelectedIndex >= 0 Then
-          RemoveSelectedEntry(tbLastSearchDirs, Configuration.listLastSearchDirs)
+            b Is lastSearchDirsComboBox AndAlso
+           lastSearchDirsComboBox.DroppedDown AndAlso
+           lastSearchDirsComboBox.SelectedIndex >= 0 Then
+          RemoveSelectedEntry(lastSearchDirsComboBox, Configuration.listLastSearchDirs)
         End If
 
-        If c.KeyCode = Keys.Delete AndAlso b Is FolderBrowserDialog Then
+        If c.KeyCode = Keys.Delete AndAlso b Is folderList Then
           OnRemoveFolderClick(Me, Nothing)
         End If
       End Sub
@@ -276,34 +276,34 @@ Namespace ___codefort
         End If
       End Sub
       Private Sub ClearRecentItems(ByVal b As Object, ByVal E As EventArgs)
-        FolderBrowserDialog.Items.Clear()
+        folderList.Items.Clear()
         RefreshFolderList(Me, Nothing)
       End Sub
       Private Sub TogglePanel(ByVal sender As Object, ByVal e As EventArgs)
         ' ImageIndex 38 marks the panel as shown. The panel and the results box move by the same
         ' 128 pixels in opposite directions, so their combined height stays constant, and both
         ' branches must stay mirror images.
-        If (olvColumnHeaderDate.ImageIndex = 38) Then
-          Me.panelInfoOutput.Height = CInt(Me.panelInfoOutput.Height - 128)
-          olvColumnHeaderDate.ImageIndex = 39
+        If (buttonToggleSearchOptions.ImageIndex = 38) Then
+          Me.panelSearchOptions.Height = Me.panelSearchOptions.Height - 128
+          buttonToggleSearchOptions.ImageIndex = 39
           Me.groupboxResults.Location = New Point(Me.groupboxResults.Location.X, Me.groupboxResults.Location.Y - 128)
-          Me.groupboxResults.Height = CInt(Me.groupboxResults.Height + 128)
-          Me.panelInfoOutput.Visible = False
+          Me.groupboxResults.Height = Me.groupboxResults.Height + 128
+          Me.panelSearchOptions.Visible = False
         Else
-          Me.panelInfoOutput.Height = CInt(Me.panelInfoOutput.Height + 128)
-          olvColumnHeaderDate.ImageIndex = 38
+          Me.panelSearchOptions.Height = Me.panelSearchOptions.Height + 128
+          buttonToggleSearchOptions.ImageIndex = 38
           Me.groupboxResults.Location = New Point(Me.groupboxResults.Location.X,
           Me.groupboxResults.Location.Y + 128)
-          Me.groupboxResults.Height = CInt(Me.groupboxResults.Height - 128)
-          Me.panelInfoOutput.Visible = True
+          Me.groupboxResults.Height = Me.groupboxResults.Height - 128
+          Me.panelSearchOptions.Visible = True
         End If
       End Sub
       Private Sub ApplyResultFilter(ByVal b As Object, ByVal E As EventArgs)
 
         CountDuplicates()
         ' The filter texts are stored upper-cased.
-        _nameFilter = searchNameLike.Text.ToUpper()
-        _extensionFilter = searchNameNotLike.Text.ToUpper()
+        _nameFilter = nameFilterTextBox.Text.ToUpper()
+        _extensionFilter = extensionFilterTextBox.Text.ToUpper()
         _folderFilter = pathFilter.Text.ToUpper()
 
         ' Filtering is switched off only when all three texts are empty and all four checkboxes
@@ -320,12 +320,12 @@ Namespace ___codefort
           ' current caption.
           If Not groupboxResults.Text = "Results (filtered)" Then
             groupboxResults.Text = "Results (filtered)"
-            buttonResultListMenu.Visible = True
+            labelFiltered.Visible = True
           End If
         Else
           If Not groupboxResults.Text = "Results" Then
             groupboxResults.Text = "Results"
-            buttonResultListMenu.Visible = False
+            labelFiltered.Visible = False
           End If
         End If
         ' The visible count changes with the filter, so the status line is rebuilt.
@@ -361,15 +361,15 @@ Namespace ___codefort
       End Sub
 
       Private Sub UpdateSizeFormat()
-        If (sizeCombo.Checked) Then
+        If (sizeAutoMenuItem.Checked) Then
           columnSize.AspectToStringConverter = AddressOf FormatSize
-        ElseIf (byteCombo.Checked) Then
+        ElseIf (sizeBytesMenuItem.Checked) Then
           columnSize.AspectToStringConverter = AddressOf FormatRawCount
-        ElseIf (mbCombo.Checked) Then
+        ElseIf (sizeMbMenuItem.Checked) Then
           columnSize.AspectToStringConverter = AddressOf FormatTime
-        ElseIf (gbCombo.Checked) Then
+        ElseIf (sizeGbMenuItem.Checked) Then
           columnSize.AspectToStringConverter = AddressOf FormatDuration
-        ElseIf (kbCombo.Checked) Then
+        ElseIf (sizeKbMenuItem.Checked) Then
           columnSize.AspectToStringConverter = AddressOf FormatVersion
         End If
       End Sub
@@ -427,12 +427,12 @@ Namespace ___codefort
           openMenuItem.Enabled = True
           openFolderMenuItem.Enabled = True
           openWithMenuItem.Enabled = True
-          buttonResultResultMenu.Enabled = True
+          resultsMenu.Enabled = True
         Else
           openMenuItem.Enabled = False
           openFolderMenuItem.Enabled = False
           openWithMenuItem.Enabled = False
-          buttonResultResultMenu.Enabled = False
+          resultsMenu.Enabled = False
         End If
 
 
@@ -443,7 +443,7 @@ Namespace ___codefort
           copyFolderMenuItem.Enabled = True
           copyMd5MenuItem.Enabled = True
           removeMenuItem.Enabled = True
-          CopierMenu.Enabled = True
+          copyFilesMenuItem.Enabled = True
           exportMenuItem.Enabled = True
 
           _selectedSize = 0
@@ -467,17 +467,17 @@ Namespace ___codefort
           copyFolderMenuItem.Enabled = False
           copyMd5MenuItem.Enabled = False
           removeMenuItem.Enabled = False
-          CopierMenu.Enabled = False
+          copyFilesMenuItem.Enabled = False
           exportMenuItem.Enabled = False
         End If
 
-        labelListViewFilter.Text = _statusText.ToString()
+        labelStatus.Text = _statusText.ToString()
       End Sub
 
 
       Private Sub ClearSearchBox(ByVal b As Object, ByVal E As EventArgs)
-        searchNameLike.Text = ""
-        searchNameLike.Focus()
+        nameFilterTextBox.Text = ""
+        nameFilterTextBox.Focus()
       End Sub
 
       Private Sub ClearFolderBox(ByVal b As Object, ByVal E As EventArgs)
@@ -493,7 +493,7 @@ Namespace ___codefort
 
       Private Sub OnFillFreeSpaceChanged(ByVal b As Object, ByVal E As EventArgs)
 
-        If toolstripFillSpace.Checked Then
+        If fillFreeSpaceMenuItem.Checked Then
           columnPath.FillsFreeSpace = True
         Else
           columnPath.FillsFreeSpace = False

@@ -18,8 +18,8 @@ Namespace ___codefort
         ''' </summary>
         Private Sub OnRegexHelperClick(ByVal sender As Object, ByVal e As EventArgs)
             Dim target As ComboBox = SearchPatternComboBox
-            If sender Is AddFilesToExcludeList Then target = ExcludeFilesComboBox
-            If sender Is addFoldersToExcludeList Then target = ExcludeFoldersComboBox
+            If sender Is buttonRegexExcludeFiles Then target = ExcludeFilesComboBox
+            If sender Is buttonRegexExcludeFolders Then target = ExcludeFoldersComboBox
 
             Using dlg As New RegexPatternsForm()
                 dlg.StartPosition = FormStartPosition.CenterParent
@@ -96,7 +96,7 @@ Namespace ___codefort
         Friend Sub SaveSearchCriteria(ByVal path As String)
             Dim criteria As New SearchCriteria()
             criteria.SearchPattern = SearchPatternComboBox.Text
-            criteria.SearchFolders = FolderBrowserDialog.Items.Cast(Of Object)().Select(Function(f) f.ToString()).ToList()
+            criteria.SearchFolders = folderList.Items.Cast(Of Object)().Select(Function(f) f.ToString()).ToList()
             criteria.SearchPatternMode = ComboBoxExtendedSearchPatternMode.SelectedIndex
             criteria.IncludeSubDirsChecked = IncludeSubDirsCheckbox.Checked
             criteria.CheckBoxShowDir = m_CheckBoxShowDir.Checked
@@ -113,7 +113,7 @@ Namespace ___codefort
                 Dim criteria As SearchCriteria = ReadXml(Of SearchCriteria)(path)
                 SearchPatternComboBox.Text = If(criteria.SearchPattern, "")
                 If criteria.SearchFolders IsNot Nothing Then
-                    FolderBrowserDialog.Items.Clear()
+                    folderList.Items.Clear()
                     For Each folder As String In criteria.SearchFolders
                         AddSearchFolder(folder)
                     Next
@@ -133,17 +133,17 @@ Namespace ___codefort
         Friend Sub SaveRestrictions(ByVal path As String)
             Dim r As New Restritions()
             r.ContainingChecked = ContainsCheckBox.Checked
-            r.AsciiChecked = MyAsciiCheckBox.Checked
-            r.UnicodeChecked = MyUnicodeCheckBox.Checked
-            r.ContainingText = TextBox1.Text
+            r.AsciiChecked = asciiRadio.Checked
+            r.UnicodeChecked = unicodeRadio.Checked
+            r.ContainingText = containingTextBox.Text
             r.notContainingChecked = notContainsCheckBox.Checked
-            r.notAsciiChecked = notAsciiCheckBox.Checked
-            r.notUnicodeChecked = notUnicodeCheckBox.Checked
-            r.notContainingText = notTextBox1.Text
-            r.ComboLargerthan = ComboBox2.SelectedIndex
-            r.TextBoxLargerthan = TextBox2.Text
-            r.ComboSmallerthan = ComboBox1.SelectedIndex
-            r.TextBoxSmallerthan = TextBox3.Text
+            r.notAsciiChecked = notAsciiRadio.Checked
+            r.notUnicodeChecked = notUnicodeRadio.Checked
+            r.notContainingText = notContainingTextBox.Text
+            r.ComboLargerthan = largerThanUnitComboBox.SelectedIndex
+            r.TextBoxLargerthan = largerThanTextBox.Text
+            r.ComboSmallerthan = smallerThanUnitComboBox.SelectedIndex
+            r.TextBoxSmallerthan = smallerThanTextBox.Text
             r.NewerThanChecked = NewerThanCheckBox.Checked
             r.NewerThanDateTime = NewerThanDate.Value
             r.OlderThanChecked = OlderThanCheckBox.Checked
@@ -171,17 +171,17 @@ Namespace ___codefort
             Try
                 Dim r As Restritions = ReadXml(Of Restritions)(path)
                 ContainsCheckBox.Checked = r.ContainingChecked
-                MyAsciiCheckBox.Checked = r.AsciiChecked
-                MyUnicodeCheckBox.Checked = r.UnicodeChecked
-                TextBox1.Text = r.ContainingText
+                asciiRadio.Checked = r.AsciiChecked
+                unicodeRadio.Checked = r.UnicodeChecked
+                containingTextBox.Text = r.ContainingText
                 notContainsCheckBox.Checked = r.notContainingChecked
-                notAsciiCheckBox.Checked = r.notAsciiChecked
-                notUnicodeCheckBox.Checked = r.notUnicodeChecked
-                notTextBox1.Text = r.notContainingText
-                ComboBox2.SelectedIndex = r.ComboLargerthan
-                TextBox2.Text = r.TextBoxLargerthan
-                ComboBox1.SelectedIndex = r.ComboSmallerthan
-                TextBox3.Text = r.TextBoxSmallerthan
+                notAsciiRadio.Checked = r.notAsciiChecked
+                notUnicodeRadio.Checked = r.notUnicodeChecked
+                notContainingTextBox.Text = r.notContainingText
+                largerThanUnitComboBox.SelectedIndex = r.ComboLargerthan
+                largerThanTextBox.Text = r.TextBoxLargerthan
+                smallerThanUnitComboBox.SelectedIndex = r.ComboSmallerthan
+                smallerThanTextBox.Text = r.TextBoxSmallerthan
                 NewerThanCheckBox.Checked = r.NewerThanChecked
                 NewerThanDate.Value = r.NewerThanDateTime
                 OlderThanCheckBox.Checked = r.OlderThanChecked
@@ -306,7 +306,7 @@ Namespace ___codefort
             Next
 
             If folders.Count > 0 Then
-                FolderBrowserDialog.Items.Clear()
+                folderList.Items.Clear()
                 For Each folder As String In folders
                     AddSearchFolder(folder)
                 Next

@@ -44,12 +44,12 @@ Namespace ___codefort
         'tray
         Private Sub SetupTrayIcon()
 
-            notiftry.Icon = Me.Icon
-            notiftry.Text = Me.Text
+            trayIcon.Icon = Me.Icon
+            trayIcon.Text = Me.Text
 
             SetTrayMenus()
 
-            AddHandler notiftry.DoubleClick, AddressOf RestoreFromTray
+            AddHandler trayIcon.DoubleClick, AddressOf RestoreFromTray
 
         End Sub
 
@@ -65,7 +65,7 @@ Namespace ___codefort
             ' always on top.
             Me.TopMost = True
             Me.TopMost = False
-            notiftry.Visible = False
+            trayIcon.Visible = False
 
         End Sub
 
@@ -74,7 +74,7 @@ Namespace ___codefort
             ' Invoke on a form that is closing.
             ClosingPleaseWait = True
             ' The tray icon is hidden before the form goes, so none is left behind at shutdown.
-            notiftry.Visible = False
+            trayIcon.Visible = False
 
             ' Unregister all hotkeys
             NativeMethods.UnregisterHotKey(Handle, 0)
@@ -133,29 +133,29 @@ Namespace ___codefort
             Configuration.OlderThanDateTimeAccessed = olderthanAccessedDate.Value
 
 
-            Configuration.ContainingText = TextBox1.Text
-            Configuration.AsciiChecked = MyAsciiCheckBox.Checked
-            Configuration.UnicodeChecked = MyUnicodeCheckBox.Checked
-            Configuration.UnicodeCase = uCase.Checked
+            Configuration.ContainingText = containingTextBox.Text
+            Configuration.AsciiChecked = asciiRadio.Checked
+            Configuration.UnicodeChecked = unicodeRadio.Checked
+            Configuration.UnicodeCase = matchCaseCheckBox.Checked
 
-            Configuration.notContainingText = notTextBox1.Text
-            Configuration.notAsciiChecked = notAsciiCheckBox.Checked
-            Configuration.notUnicodeChecked = notUnicodeCheckBox.Checked
-            Configuration.notUnicodeCase = uCaseNot.Checked
+            Configuration.notContainingText = notContainingTextBox.Text
+            Configuration.notAsciiChecked = notAsciiRadio.Checked
+            Configuration.notUnicodeChecked = notUnicodeRadio.Checked
+            Configuration.notUnicodeCase = notMatchCaseCheckBox.Checked
 
 
-            Configuration.TextBoxLargerthan = TextBox2.Text
-            Configuration.TextBoxSmallerthan = TextBox3.Text
+            Configuration.TextBoxLargerthan = largerThanTextBox.Text
+            Configuration.TextBoxSmallerthan = smallerThanTextBox.Text
 
             ' SelectedIndex is -1 when nothing is chosen; that case is stored as 0, the first
             ' unit.
-            If ComboBox2.SelectedIndex >= 0 Then
-                Configuration.ComboLargerthan = ComboBox2.SelectedIndex
+            If largerThanUnitComboBox.SelectedIndex >= 0 Then
+                Configuration.ComboLargerthan = largerThanUnitComboBox.SelectedIndex
             Else
                 Configuration.ComboLargerthan = 0
             End If
-            If ComboBox1.SelectedIndex >= 0 Then
-                Configuration.ComboSmallerthan = ComboBox1.SelectedIndex
+            If smallerThanUnitComboBox.SelectedIndex >= 0 Then
+                Configuration.ComboSmallerthan = smallerThanUnitComboBox.SelectedIndex
             Else
                 Configuration.ComboSmallerthan = 0
             End If
@@ -183,7 +183,7 @@ Namespace ___codefort
                 'add included folders
                 If dlg.listIncludedFolders.Count > 0 Then
                     'clear folder list
-                    FolderBrowserDialog.Items.Clear()
+                    folderList.Items.Clear()
                     For Each fol As String In dlg.listIncludedFolders
                         AddSearchFolder(fol)
                     Next
@@ -206,14 +206,14 @@ Namespace ___codefort
 
                 Dim folderAlreadyInList As Boolean = False
 
-                For Each folder In FolderBrowserDialog.Items
+                For Each folder In folderList.Items
                     If folder.ToString().ToLower() = caseInSensStr Then
                         folderAlreadyInList = True
                     End If
                 Next
 
                 If folderAlreadyInList = False Then
-                    FolderBrowserDialog.Items.Add(foldername)
+                    folderList.Items.Add(foldername)
                 End If
             Catch
             End Try
@@ -221,15 +221,15 @@ Namespace ___codefort
         End Sub
 
         Private Sub OnRemoveFolderClick(ByVal sender As Object, ByVal e As EventArgs)
-            Dim removeList As ListBox.SelectedObjectCollection = FolderBrowserDialog.SelectedItems
+            Dim removeList As ListBox.SelectedObjectCollection = folderList.SelectedItems
             'in case it's empty
-            If FolderBrowserDialog.SelectedIndex = -1 Then
+            If folderList.SelectedIndex = -1 Then
             Else
                 Dim i As Integer
                 ' SelectedItems shrinks as items are removed, so it is walked from the end to keep
                 ' the remaining indexes valid.
                 For i = removeList.Count - 1 To 0 Step -1
-                    FolderBrowserDialog.Items.Remove(removeList(i))
+                    folderList.Items.Remove(removeList(i))
                 Next
             End If
         End Sub
@@ -240,12 +240,12 @@ Namespace ___codefort
 
         Private Sub OnStartSearchClick(ByVal sender As Object, ByVal e As EventArgs)
             'must have at least one directory
-            If FolderBrowserDialog.Items.Count = 0 Then
+            If folderList.Items.Count = 0 Then
                 MessageBox.Show("Please choose folders to search in!" + Environment.NewLine + "You can drag folders from Explorer or add manually.", "Error", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 OnAddFolderClick(Me, Nothing)
             Else
 
-                FolderBrowserDialog.TopIndex = 0
+                folderList.TopIndex = 0
                 olvSearchResults.SelectObjects(Nothing)
                 'reset aborted state
                 pbProgressBar.Aborted = False
@@ -329,7 +329,7 @@ Namespace ___codefort
                 Dim ListOfPathsSearched As String = ""
                 ' Folders are joined as one history entry, for example "C:\a|D:\b". The leading
                 ' "|" added by the loop is removed below.
-                For Each subfolder In Me.FolderBrowserDialog.Items
+                For Each subfolder In Me.folderList.Items
                     ListOfPathsSearched &= "|" & subfolder
                 Next
                 'Remove leading "|"
@@ -350,8 +350,8 @@ Namespace ___codefort
                     Configuration.listLastSearchDirs.Remove(ListOfPathsSearched)
                     Configuration.listLastSearchDirs.Insert(0, ListOfPathsSearched)
                 End If
-                tbLastSearchDirs.Items.Clear()
-                tbLastSearchDirs.Items.AddRange(Configuration.listLastSearchDirs.ToArray)
+                lastSearchDirsComboBox.Items.Clear()
+                lastSearchDirsComboBox.Items.AddRange(Configuration.listLastSearchDirs.ToArray)
 
                 '_________________ END save last searched paths ____________________________
 
@@ -408,37 +408,37 @@ Namespace ___codefort
                 '_________________ END save last excluded folders ____________________________
 
 
-                Dim asciiEncoding As Encoding = If(MyAsciiCheckBox.Checked, Encoding.ASCII, Encoding.Unicode)
+                Dim asciiEncoding As Encoding = If(asciiRadio.Checked, Encoding.ASCII, Encoding.Unicode)
 
-                Dim asciiEncodingNOT As Encoding = If(notAsciiCheckBox.Checked, Encoding.ASCII, Encoding.Unicode)
+                Dim asciiEncodingNOT As Encoding = If(notAsciiRadio.Checked, Encoding.ASCII, Encoding.Unicode)
 
                 'convert units of measurement to bytes
                 Dim coefficient_sizeFrom As Int64 = 0
                 Dim coefficient_sizeTo As Int64 = 9223372036854775807
-                Select Case ComboBox2.SelectedIndex
+                Select Case largerThanUnitComboBox.SelectedIndex
                     Case 0
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(TextBox2.Text)
+                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text)
                         Catch
                         End Try
                     Case 1
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(TextBox2.Text) * 1024
+                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text) * 1024
                         Catch
                         End Try
                     Case 2
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(TextBox2.Text) * 1024 * 1024
+                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024
                         Catch
                         End Try
                     Case 3
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(TextBox2.Text) * 1024 * 1024 * 1024
+                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024 * 1024
                         Catch
                         End Try
                     Case 4
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(TextBox2.Text) * 1024 * 1024 * 1024 * 1024
+                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024 * 1024 * 1024
                         Catch
                         End Try
                 End Select
@@ -446,17 +446,17 @@ Namespace ___codefort
                 ' On a parse failure or overflow the upper limit stays at Int64.MaxValue, which
                 ' means no upper limit.
                 Try
-                    Select Case ComboBox1.SelectedIndex
+                    Select Case smallerThanUnitComboBox.SelectedIndex
                         Case 0
-                            coefficient_sizeTo = Convert.ToInt64(TextBox3.Text)
+                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text)
                         Case 1
-                            coefficient_sizeTo = Convert.ToInt64(TextBox3.Text) * 1024
+                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text) * 1024
                         Case 2
-                            coefficient_sizeTo = Convert.ToInt64(TextBox3.Text) * 1024 * 1024
+                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024
                         Case 3
-                            coefficient_sizeTo = Convert.ToInt64(TextBox3.Text) * 1024 * 1024 * 1024
+                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024 * 1024
                         Case 4
-                            coefficient_sizeTo = Convert.ToInt64(TextBox3.Text) * 1024 * 1024 * 1024 * 1024
+                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024 * 1024 * 1024
                     End Select
                 Catch
                 End Try
@@ -481,7 +481,7 @@ Namespace ___codefort
                 ' The search gets its own list, so editing the folder box during a search does not
                 ' change the running folder set.
                 Dim searchFolders As New List(Of String)()
-                For Each folder As String In FolderBrowserDialog.Items
+                For Each folder As String In folderList.Items
                     searchFolders.Add(folder)
                 Next
 
@@ -515,9 +515,9 @@ Namespace ___codefort
                     newerthanCreatedCheckBox.Checked, newerthanCreatedDate.Value, olderthanCreatedCheckBox.Checked,
                     olderthanCreatedDate.Value, newerthanAccessedCheckBox.Checked, newerthanAccessedDate.Value,
                     olderthanAccessedCheckBox.Checked, olderthanAccessedDate.Value, LargerThanCheckBox.Checked,
-                    coefficient_sizeFrom, SmallerCheckBox.Checked, coefficient_sizeTo, ContainsCheckBox.Checked, TextBox1.Text,
-                    asciiEncoding, uCase.Checked, notContainsCheckBox.Checked, notTextBox1.Text, asciiEncodingNOT,
-                    uCaseNot.Checked, Not m_CheckBoxShowDir.Checked, ComboBoxExtendedSearchPatternMode.SelectedIndex,
+                    coefficient_sizeFrom, SmallerCheckBox.Checked, coefficient_sizeTo, ContainsCheckBox.Checked, containingTextBox.Text,
+                    asciiEncoding, matchCaseCheckBox.Checked, notContainsCheckBox.Checked, notContainingTextBox.Text, asciiEncodingNOT,
+                    notMatchCaseCheckBox.Checked, Not m_CheckBoxShowDir.Checked, ComboBoxExtendedSearchPatternMode.SelectedIndex,
                     ComboBoxExcludeNamePatternMode.SelectedIndex, ComboBoxExcludeSubFolderPatternMode.SelectedIndex, maxNumberofResults, maxFolderDepth)
 
                 ' False means a search is already running. The options and history above have been
@@ -530,11 +530,11 @@ Namespace ___codefort
                     StopButton.Focus()
 
                     'pause button
-                    PauseSearchButtonMS_toolstrip.Text = " Pause"
-                    PauseSearchButtonMS_toolstrip.ImageIndex = 26
+                    pauseMenuItem.Text = " Pause"
+                    pauseMenuItem.ImageIndex = 26
 
                     'clear selection
-                    FolderBrowserDialog.SelectedIndex = -1
+                    folderList.SelectedIndex = -1
 
                     olvSearchResults.SetObjects(GetResultsCopy())
                     ' Clears any sort order left from the previous results before the new search
@@ -543,11 +543,11 @@ Namespace ___codefort
                     olvSearchResults.RebuildColumns()
 
 
-                    If AlwaysShowCachedResultsCheckbox.Checked = True Then
-                        If Me.olvColumnHeaderDate.ImageIndex = 38 Then
+                    If foldPanelsCheckBox.Checked = True Then
+                        If Me.buttonToggleSearchOptions.ImageIndex = 38 Then
                             TogglePanel(Me, Nothing)
                         End If
-                        If Me.olvColumnHeader2Date.ImageIndex = 38 Then
+                        If Me.buttonToggleExcludeOptions.ImageIndex = 38 Then
                             SortPathsCachedByDateDesc(Me, Nothing)
                         End If
                     End If
@@ -559,7 +559,7 @@ Namespace ___codefort
 
 
                     'time the search
-                    Stopped.Restart()
+                    searchStopwatch.Restart()
                     'refresh the UI every 300 ms
                     UITimer.Interval = 300
                     'start the timer, enabling it
@@ -587,22 +587,22 @@ Namespace ___codefort
 
         Private Sub OnSizeLargerCheckChanged(ByVal sender As Object, ByVal e As EventArgs)
             If LargerThanCheckBox.Checked = True Then
-                TextBox2.Enabled = True
-                ComboBox2.Enabled = True
+                largerThanTextBox.Enabled = True
+                largerThanUnitComboBox.Enabled = True
             Else
-                TextBox2.Enabled = False
-                ComboBox2.Enabled = False
+                largerThanTextBox.Enabled = False
+                largerThanUnitComboBox.Enabled = False
             End If
             UpdateSizeFilterIcon()
         End Sub
 
         Private Sub OnSizeSmallerCheckChanged(ByVal sender As Object, ByVal e As EventArgs)
             If SmallerCheckBox.Checked = True Then
-                TextBox3.Enabled = True
-                ComboBox1.Enabled = True
+                smallerThanTextBox.Enabled = True
+                smallerThanUnitComboBox.Enabled = True
             Else
-                TextBox3.Enabled = False
-                ComboBox1.Enabled = False
+                smallerThanTextBox.Enabled = False
+                smallerThanUnitComboBox.Enabled = False
             End If
             UpdateSizeFilterIcon()
         End Sub
@@ -618,15 +618,15 @@ Namespace ___codefort
 
         Private Sub OnContainingTextCheckChanged(ByVal sender As Object, ByVal e As EventArgs)
             If Me.ContainsCheckBox.Checked = True Then
-                Me.TextBox1.Enabled = True
-                Me.MyAsciiCheckBox.Enabled = True
-                Me.MyUnicodeCheckBox.Enabled = True
-                Me.uCase.Enabled = True
+                Me.containingTextBox.Enabled = True
+                Me.asciiRadio.Enabled = True
+                Me.unicodeRadio.Enabled = True
+                Me.matchCaseCheckBox.Enabled = True
             Else
-                Me.TextBox1.Enabled = False
-                Me.MyAsciiCheckBox.Enabled = False
-                Me.MyUnicodeCheckBox.Enabled = False
-                Me.uCase.Enabled = False
+                Me.containingTextBox.Enabled = False
+                Me.asciiRadio.Enabled = False
+                Me.unicodeRadio.Enabled = False
+                Me.matchCaseCheckBox.Enabled = False
             End If
             UpdateContentFilterIcon()
         End Sub
@@ -635,15 +635,15 @@ Namespace ___codefort
         Private Sub OnNotContainingTextCheckChanged(ByVal sender As Object, ByVal e As EventArgs)
 
             If notContainsCheckBox.Checked Then
-                notTextBox1.Enabled = True
-                notAsciiCheckBox.Enabled = True
-                notUnicodeCheckBox.Enabled = True
-                uCaseNot.Enabled = True
+                notContainingTextBox.Enabled = True
+                notAsciiRadio.Enabled = True
+                notUnicodeRadio.Enabled = True
+                notMatchCaseCheckBox.Enabled = True
             Else
-                notTextBox1.Enabled = False
-                notAsciiCheckBox.Enabled = False
-                notUnicodeCheckBox.Enabled = False
-                uCaseNot.Enabled = False
+                notContainingTextBox.Enabled = False
+                notAsciiRadio.Enabled = False
+                notUnicodeRadio.Enabled = False
+                notMatchCaseCheckBox.Enabled = False
             End If
             UpdateContentFilterIcon()
         End Sub
@@ -963,17 +963,17 @@ Namespace ___codefort
         Private Sub EnableControlsAfterSearch()
 
             ComboBoxExtendedSearchPatternMode.Enabled = True
-            PatternOptionControl1.Enabled = True
-            PatternOptionControl2.Enabled = True
+            buttonRegexPattern.Enabled = True
+            labelMode.Enabled = True
             _duplicateNameCheck.Enabled = True
             _duplicateHashCheck.Enabled = True
             _excludeFiles.Enabled = True
             _excludeFolders.Enabled = True
-            tbLastSearchDirs.Enabled = True
-            SearchOptionControl1.Enabled = True
-            SearchOptionControl2.Enabled = True
-            SearchOptionControl3.Enabled = True
-            SearchOptionControl4.Enabled = True
+            lastSearchDirsComboBox.Enabled = True
+            labelLimits.Enabled = True
+            labelModified.Enabled = True
+            labelCreated.Enabled = True
+            labelAccessed.Enabled = True
 
             ShellNative.SetProgressState(Me.Handle, ShellNative.ShellFlags.NoProgress)
 
@@ -993,9 +993,9 @@ Namespace ___codefort
             ' The timer and stopwatch are stopped before Elapsed is read, so the time shown is
             ' final.
             UITimer.Enabled = False
-            Stopped.Stop()
+            searchStopwatch.Stop()
 
-            Dim etime As TimeSpan = Stopped.Elapsed
+            Dim etime As TimeSpan = searchStopwatch.Elapsed
             ' Days are not shown. Zero hours and minutes are trimmed, so 0 h 2 m 5 s shows as
             ' "02m:05s" and 45 s as "45s". "00m:" is also removed when hours are set: 1 h 0 m 5 s
             ' shows as "01h:05s".
@@ -1003,10 +1003,10 @@ Namespace ___codefort
 
             pbProgressBar.Text &= timerformated.Replace("00h:", "").Replace("00m:", "")
 
-            StopSearchButtonMS_toolstrip.Enabled = True
-            FolderBrowserDialogUtilitiesMenu.Enabled = True
-            FolderBrowserDialog.Enabled = True
-            FolderOptionsControl.Enabled = True
+            searchMenuItem.Enabled = True
+            folderListMenu.Enabled = True
+            folderList.Enabled = True
+            folderButtonsPanel.Enabled = True
             IncludeSubDirsCheckbox.Enabled = True
             SearchPatternComboBox.Enabled = True
             NewerThanCheckBox.Enabled = True
@@ -1014,14 +1014,14 @@ Namespace ___codefort
             ExcludeFilesCheckbox.Enabled = True
             If ExcludeFilesCheckbox.Checked Then
                 ExcludeFilesComboBox.Enabled = True
-                AddFilesToExcludeList.Enabled = True
+                buttonRegexExcludeFiles.Enabled = True
                 ComboBoxExcludeNamePatternMode.Enabled = True
             End If
 
             ExcludeFoldersCheckbox.Enabled = True
             If ExcludeFoldersCheckbox.Checked Then
                 ExcludeFoldersComboBox.Enabled = True
-                addFoldersToExcludeList.Enabled = True
+                buttonRegexExcludeFolders.Enabled = True
                 ComboBoxExcludeSubFolderPatternMode.Enabled = True
             End If
 
@@ -1056,37 +1056,37 @@ Namespace ___codefort
 
             ContainsCheckBox.Enabled = True
             If ContainsCheckBox.Checked Then
-                TextBox1.Enabled = True
-                MyAsciiCheckBox.Enabled = True
-                MyUnicodeCheckBox.Enabled = True
-                uCase.Enabled = True
+                containingTextBox.Enabled = True
+                asciiRadio.Enabled = True
+                unicodeRadio.Enabled = True
+                matchCaseCheckBox.Enabled = True
             End If
 
             notContainsCheckBox.Enabled = True
             If notContainsCheckBox.Checked Then
-                notTextBox1.Enabled = True
-                notAsciiCheckBox.Enabled = True
-                notUnicodeCheckBox.Enabled = True
-                uCaseNot.Enabled = True
+                notContainingTextBox.Enabled = True
+                notAsciiRadio.Enabled = True
+                notUnicodeRadio.Enabled = True
+                notMatchCaseCheckBox.Enabled = True
             End If
 
             StopButton.Enabled = False
             PlayPauseSearchButton.Enabled = True
             PlayPauseSearchButton.Visible = True
-            PauseSearchButtonMS_toolstrip.Visible = False
+            pauseMenuItem.Visible = False
             m_CheckBoxShowDir.Enabled = True
             m_CheckBoxShowFiles.Enabled = True
             LargerThanCheckBox.Enabled = True
             SmallerCheckBox.Enabled = True
 
             If LargerThanCheckBox.Checked Then
-                TextBox2.Enabled = True
-                ComboBox2.Enabled = True
+                largerThanTextBox.Enabled = True
+                largerThanUnitComboBox.Enabled = True
             End If
 
             If SmallerCheckBox.Checked Then
-                TextBox3.Enabled = True
-                ComboBox1.Enabled = True
+                smallerThanTextBox.Enabled = True
+                smallerThanUnitComboBox.Enabled = True
             End If
         End Sub
 
