@@ -52,8 +52,8 @@ Public Class OpenAndCopyTests
             _form.openWithMenuItem.PerformClick()
             _form.CallHandler("buttonOpenCmd_Click")
             TestSupport.SelectNames(_form, "a.txt", "b.txt")
-            _form.CallHandler("buttonLastOpen_Click")
-            _form.CallHandler("buttonLastOpenWithNotepadPlusPlus_Click")
+            _form.CallHandler("buttonOpenWithNotepad_Click")
+            _form.CallHandler("buttonOpenWithNotepadPlusPlus_Click")
             _form.CallHandler("buttonShowItemInfo")
             _form.CallHandler("OnOpenClick")
             TestSupport.SelectNames(_form, "sub")
@@ -97,7 +97,7 @@ Public Class OpenAndCopyTests
         Assert.StartsWith("00000000  68 65 6C 6C 6F", MainForm.HexDump(Path.Combine(_tree, "a.txt"), 65536))
         Assert.EndsWith(" hello" & Environment.NewLine, MainForm.HexDump(Path.Combine(_tree, "a.txt"), 65536))
         TestSupport.SelectNames(_form, "sub")
-        _form.CallHandler("buttonSeachWithCSearcher_Click")
+        _form.CallHandler("buttonSearchWithCSearcher_Click")
         Assert.Equal({ResultPath(_tree, "sub")}, _form.folderList.Items.Cast(Of String)().ToArray())
     End Sub
 

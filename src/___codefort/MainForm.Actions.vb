@@ -13,7 +13,7 @@ Namespace ___codefort
             Configuration = SettingsStore.LoadSettings()
             RestoreSettings()
             myThreadsEndedSyncHandler = New ThreadEndedSyncHandler(AddressOf OnSearchFinished)
-            SearchWorker.threadEndedCallback = AddressOf NotifySearchProgress
+            SearchWorker.threadEndedCallback = AddressOf NotifySearchFinished
             InitializeResultList()
             If Not olvSearchResults.RestoreState(Configuration.ResultsListViewState) Then
                 olvSearchResults.RebuildColumns()
@@ -210,7 +210,7 @@ Namespace ___codefort
                     OpenSelectedItems(Me, Nothing)
                 Case Keys.Delete
                     ' Shift+Delete preselects permanent deletion, as a String sender asks.
-                    OnRemoveResultsClick(If(e.Shift, CObj("permanent"), Nothing), Nothing)
+                    OnDeleteClick(If(e.Shift, CObj("permanent"), Nothing), Nothing)
                 Case Else
                     Return
             End Select
@@ -220,7 +220,7 @@ Namespace ___codefort
         ''' <summary>
         ''' Folds and unfolds the exclude panel; the mirror of TogglePanel for the second panel.
         ''' </summary>
-        Private Sub SortPathsCachedByDateDesc(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub ToggleExcludePanel(ByVal sender As Object, ByVal e As EventArgs)
             If (buttonToggleExcludeOptions.ImageIndex = 38) Then
                 Me.panelExcludeOptions.Height = Me.panelExcludeOptions.Height - 64
                 buttonToggleExcludeOptions.ImageIndex = 39
@@ -260,17 +260,17 @@ Namespace ___codefort
             Next
         End Sub
 
-        Private Sub buttonLastOpenWith_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonOpenWith_Click(ByVal sender As Object, ByVal e As EventArgs)
             For Each result As ResultInfo In SelectedResults()
                 StartProgram(New ProcessStartInfo("rundll32.exe", "shell32.dll,OpenAs_RunDLL """ & result.Path & """"))
             Next
         End Sub
 
-        Private Sub buttonLastEdit_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonEdit_Click(ByVal sender As Object, ByVal e As EventArgs)
             StartWithVerb("edit")
         End Sub
 
-        Private Sub buttonLasRunAsAdmin_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonRunAsAdmin_Click(ByVal sender As Object, ByVal e As EventArgs)
             StartWithVerb("runas")
         End Sub
 
@@ -284,13 +284,13 @@ Namespace ___codefort
             Next
         End Sub
 
-        Private Sub buttonLastOpen_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonOpenWithNotepad_Click(ByVal sender As Object, ByVal e As EventArgs)
             For Each result As ResultInfo In SelectedResults()
                 StartProgram(New ProcessStartInfo(Environment.GetEnvironmentVariable("windir") & "\system32\notepad.exe", """" & result.Path & """"))
             Next
         End Sub
 
-        Private Sub buttonLastOpenWithNotepadPlusPlus_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonOpenWithNotepadPlusPlus_Click(ByVal sender As Object, ByVal e As EventArgs)
             Dim notepadPlusPlus As String = AppPathsRegistry.FindAppPath("notepad++.exe")
             For Each result As ResultInfo In SelectedResults()
                 StartProgram(New ProcessStartInfo(notepadPlusPlus, """" & result.Path & """"))
@@ -300,7 +300,7 @@ Namespace ___codefort
         ''' <summary>
         ''' Shows the first 64 KB of each selected file as offset, hex bytes and printable text.
         ''' </summary>
-        Private Sub buttonOpenLastHexViewer_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonHexViewer_Click(ByVal sender As Object, ByVal e As EventArgs)
             For Each result As ResultInfo In SelectedResults()
                 Dim viewer As New Form()
                 Dim view As New TextBox()
@@ -367,7 +367,7 @@ Namespace ___codefort
             End If
         End Sub
 
-        Private Sub buttonLastRename_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonRename_Click(ByVal sender As Object, ByVal e As EventArgs)
             If olvSearchResults.SelectedObject IsNot Nothing Then
                 olvSearchResults.EditModel(olvSearchResults.SelectedObject)
             End If
@@ -400,7 +400,7 @@ Namespace ___codefort
             CopyLines(GetSelectedMd5Hashes())
         End Sub
 
-        Private Sub buttonRemoveNotSelected_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonRemoveSelected_Click(ByVal sender As Object, ByVal e As EventArgs)
             Dim selected As List(Of ResultInfo) = SelectedResults()
             SyncLock _results
                 _results.RemoveAll(Function(r) selected.Contains(r))
@@ -408,7 +408,7 @@ Namespace ___codefort
             RefreshResults(Me, Nothing)
         End Sub
 
-        Private Sub buttonSeachWithCSearcher_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub buttonSearchWithCSearcher_Click(ByVal sender As Object, ByVal e As EventArgs)
             folderList.Items.Clear()
             For Each result As ResultInfo In SelectedResults()
                 If Not result.isfile Then
@@ -419,12 +419,12 @@ Namespace ___codefort
 
         Private Sub buttonShowItemInfo(ByVal sender As Object, ByVal e As EventArgs)
             For Each result As ResultInfo In SelectedResults()
-                Dim info As New NativeRecord()
-                info.StructSize = Runtime.InteropServices.Marshal.SizeOf(info)
-                info.Flags = SEE_MASK_INVOKEIDLIST
-                info.PathName = "properties"
-                info.DisplayName = result.Path
-                info.Attributes = SW_SHOW
+                Dim info As New SHELLEXECUTEINFO()
+                info.cbSize = Runtime.InteropServices.Marshal.SizeOf(info)
+                info.fMask = SEE_MASK_INVOKEIDLIST
+                info.lpVerb = "properties"
+                info.lpFile = result.Path
+                info.nShow = SW_SHOW
                 ShellExecuteEx(info)
             Next
         End Sub

@@ -539,7 +539,7 @@ Namespace ___codefort
             Me.optionsTab.Controls.AddRange(New Control() {Me.labelLimits, Me.MaxResultsInput, Me.MaxDepthInput, Me.NoSaveOptionsCheckBox, Me.noErrorCheckBox, Me.alwaysOnTopCheckBox, Me.foldPanelsCheckBox})
             Me.panelSearchOptions.Controls.Add(Me.SearchAdvancedTabControl)
             '
-            'panelExcludeOptions: exclude patterns (64 pixels, folded by SortPathsCachedByDateDesc)
+            'panelExcludeOptions: exclude patterns (64 pixels, folded by ToggleExcludePanel)
             '
             Me.panelExcludeOptions.Dock = DockStyle.Top
             Me.panelExcludeOptions.Height = 64
@@ -651,17 +651,17 @@ Namespace ___codefort
             AddHandler Me.resultsMenu.DropDown.Opening, AddressOf Me.OnResultsMenuOpening
             AddHandler Me.openMenuItem.Click, AddressOf Me.OnOpenClick
             AddHandler Me.openFolderMenuItem.Click, AddressOf Me.OpenParentFolder
-            AddHandler Me.openWithMenuItem.Click, AddressOf Me.buttonLastOpenWith_Click
+            AddHandler Me.openWithMenuItem.Click, AddressOf Me.buttonOpenWith_Click
             AddHandler Me.copyNameMenuItem.Click, AddressOf Me.buttonCopyName_Click
             AddHandler Me.copyPathMenuItem.Click, AddressOf Me.buttonCopyFullPath_Click
             AddHandler Me.copyFolderMenuItem.Click, AddressOf Me.buttonCopyFolder_Click
             AddHandler Me.copyMd5MenuItem.Click, AddressOf Me.buttonCopyMD5_Click
-            AddHandler Me.copyFilesMenuItem.Click, AddressOf Me.OnCopyPathsClick
-            AddHandler Me.cutMenuItem.Click, AddressOf Me.OnCopyFilesClick
+            AddHandler Me.copyFilesMenuItem.Click, AddressOf Me.OnCopyFilesClick
+            AddHandler Me.cutMenuItem.Click, AddressOf Me.OnCutFilesClick
             AddHandler Me.md5MenuItem.Click, AddressOf Me.buttonCalculateMD5_Click
-            AddHandler Me.renameMenuItem.Click, AddressOf Me.buttonLastRename_Click
-            AddHandler Me.deleteMenuItem.Click, AddressOf Me.OnRemoveResultsClick
-            AddHandler Me.removeMenuItem.Click, AddressOf Me.buttonRemoveNotSelected_Click
+            AddHandler Me.renameMenuItem.Click, AddressOf Me.buttonRename_Click
+            AddHandler Me.deleteMenuItem.Click, AddressOf Me.OnDeleteClick
+            AddHandler Me.removeMenuItem.Click, AddressOf Me.buttonRemoveSelected_Click
             AddHandler Me.fillFreeSpaceMenuItem.CheckedChanged, AddressOf Me.OnFillFreeSpaceChanged
             For Each item As ToolStripMenuItem In Me.sizeFormatMenu.DropDownItems
                 AddHandler item.Click, AddressOf Me.OnSizeFormatClick
@@ -673,10 +673,10 @@ Namespace ___codefort
             AddHandler Me.updatesMenuItem.Click, AddressOf Me.OnCheckUpdatesClick
             AddHandler Me.addFolderMenuItem.Click, AddressOf Me.OnAddFolderClick
             AddHandler Me.removeFolderMenuItem.Click, AddressOf Me.OnRemoveFolderClick
-            AddHandler Me.clearFoldersMenuItem.Click, AddressOf Me.ClearRecentItems
+            AddHandler Me.clearFoldersMenuItem.Click, AddressOf Me.ClearFolderList
             AddHandler Me.buttonAddFolder.Click, AddressOf Me.OnAddFolderClick
             AddHandler Me.buttonRemoveFolder.Click, AddressOf Me.OnRemoveFolderClick
-            AddHandler Me.buttonClearFolders.Click, AddressOf Me.ClearRecentItems
+            AddHandler Me.buttonClearFolders.Click, AddressOf Me.ClearFolderList
             AddHandler Me.folderList.KeyDown, AddressOf Me.HandleComboKeyDown
             AddHandler Me.folderList.DragEnter, AddressOf Me.OnFolderDragEnter
             AddHandler Me.folderList.DragDrop, AddressOf Me.OnFolderDragDrop
@@ -692,7 +692,7 @@ Namespace ___codefort
             AddHandler Me.PlayPauseSearchButton.Click, AddressOf Me.OnStartSearchClick
             AddHandler Me.StopButton.Click, AddressOf Me.OnCancelSearchClick
             AddHandler Me.buttonToggleSearchOptions.Click, AddressOf Me.TogglePanel
-            AddHandler Me.buttonToggleExcludeOptions.Click, AddressOf Me.SortPathsCachedByDateDesc
+            AddHandler Me.buttonToggleExcludeOptions.Click, AddressOf Me.ToggleExcludePanel
             For Each check As CheckBox In New CheckBox() {Me.NewerThanCheckBox, Me.OlderThanCheckBox, Me.newerthanCreatedCheckBox, Me.olderthanCreatedCheckBox, Me.newerthanAccessedCheckBox, Me.olderthanAccessedCheckBox, Me.ExcludeFilesCheckbox, Me.ExcludeFoldersCheckbox}
                 AddHandler check.CheckedChanged, AddressOf Me.OnOptionCheckChanged
             Next
@@ -707,7 +707,7 @@ Namespace ___codefort
             For Each check As CheckBox In New CheckBox() {Me._duplicateNameCheck, Me._duplicateHashCheck, Me._excludeFiles, Me._excludeFolders}
                 AddHandler check.CheckedChanged, AddressOf Me.ApplyResultFilter
             Next
-            AddHandler Me.clearNameButton.Click, AddressOf Me.ClearSearchBox
+            AddHandler Me.clearNameButton.Click, AddressOf Me.ClearNameBox
             AddHandler Me.clearFolderButton.Click, AddressOf Me.ClearFolderBox
             AddHandler Me.olvSearchResults.SelectedIndexChanged, AddressOf Me.UpdateStatusText
             AddHandler Me.olvSearchResults.ColumnClick, AddressOf Me.OnColumnClick

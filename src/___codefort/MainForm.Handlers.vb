@@ -275,7 +275,7 @@ Namespace ___codefort
           m_CheckBoxShowFiles.Checked = Not m_CheckBoxShowFiles.Checked
         End If
       End Sub
-      Private Sub ClearRecentItems(ByVal b As Object, ByVal E As EventArgs)
+      Private Sub ClearFolderList(ByVal b As Object, ByVal E As EventArgs)
         folderList.Items.Clear()
         RefreshFolderList(Me, Nothing)
       End Sub
@@ -364,13 +364,13 @@ Namespace ___codefort
         If (sizeAutoMenuItem.Checked) Then
           columnSize.AspectToStringConverter = AddressOf FormatSize
         ElseIf (sizeBytesMenuItem.Checked) Then
-          columnSize.AspectToStringConverter = AddressOf FormatRawCount
+          columnSize.AspectToStringConverter = AddressOf FormatBytes
         ElseIf (sizeMbMenuItem.Checked) Then
-          columnSize.AspectToStringConverter = AddressOf FormatTime
+          columnSize.AspectToStringConverter = AddressOf FormatMegabytes
         ElseIf (sizeGbMenuItem.Checked) Then
-          columnSize.AspectToStringConverter = AddressOf FormatDuration
+          columnSize.AspectToStringConverter = AddressOf FormatGigabytes
         ElseIf (sizeKbMenuItem.Checked) Then
-          columnSize.AspectToStringConverter = AddressOf FormatVersion
+          columnSize.AspectToStringConverter = AddressOf FormatKilobytes
         End If
       End Sub
 
@@ -453,10 +453,10 @@ Namespace ___codefort
           olvSearchResults.SelectedIndices.CopyTo(selection, 0)
 
           For i As Integer = 0 To selection.Length - 1
-            Dim meh As CSearcher.ResultInfo = CType(olvSearchResults.GetModelObject(selection(i)), CSearcher.ResultInfo)
+            Dim selectedResult As CSearcher.ResultInfo = CType(olvSearchResults.GetModelObject(selection(i)), CSearcher.ResultInfo)
             ' Only positive sizes are added, so entries without a size do not lower the total.
-            If (meh.Size > 0) Then
-              _selectedSize = _selectedSize + meh.Size
+            If (selectedResult.Size > 0) Then
+              _selectedSize = _selectedSize + selectedResult.Size
             End If
           Next
 
@@ -475,7 +475,7 @@ Namespace ___codefort
       End Sub
 
 
-      Private Sub ClearSearchBox(ByVal b As Object, ByVal E As EventArgs)
+      Private Sub ClearNameBox(ByVal b As Object, ByVal E As EventArgs)
         nameFilterTextBox.Text = ""
         nameFilterTextBox.Focus()
       End Sub
@@ -616,14 +616,14 @@ Namespace ___codefort
 
             If (Matched > 0) Then
               item = New ToolStripMenuItem("Open with")
-              AddHandler item.Click, New System.EventHandler(AddressOf buttonLastOpenWith_Click)
+              AddHandler item.Click, New System.EventHandler(AddressOf buttonOpenWith_Click)
               menu.Items.Add(item)
 
               ' When a verb is missing, the entry is added disabled rather than left out, so the
               ' menu keeps the same layout.
               If (canEdit) Then
                 item = New ToolStripMenuItem("Edit")
-                AddHandler item.Click, New System.EventHandler(AddressOf buttonLastEdit_Click)
+                AddHandler item.Click, New System.EventHandler(AddressOf buttonEdit_Click)
                 menu.Items.Add(item)
               Else
                 item = New ToolStripMenuItem("Edit")
@@ -633,7 +633,7 @@ Namespace ___codefort
 
               If (canRunAs) Then
                 item = New ToolStripMenuItem("Run as administrator")
-                AddHandler item.Click, New System.EventHandler(AddressOf buttonLasRunAsAdmin_Click)
+                AddHandler item.Click, New System.EventHandler(AddressOf buttonRunAsAdmin_Click)
                 menu.Items.Add(item)
               Else
                 item = New ToolStripMenuItem("Run as administrator")
@@ -681,7 +681,7 @@ Namespace ___codefort
           If (Matched > 0 AndAlso Matched = olvSearchResults.SelectedIndices.Count) Then
             If IO.File.Exists(System.Environment.GetEnvironmentVariable("windir") & "\system32\notepad.exe") Then
               item = New ToolStripMenuItem("Open with Notepad")
-              AddHandler item.Click, New System.EventHandler(AddressOf buttonLastOpen_Click)
+              AddHandler item.Click, New System.EventHandler(AddressOf buttonOpenWithNotepad_Click)
               item.ShortcutKeys = CType(((Keys.Control) _
                               Or (Keys.N)), Keys)
               Try
@@ -696,7 +696,7 @@ Namespace ___codefort
             ' "Open with Notepad++" is offered only when an App Paths entry for it is found.
             If (AppPathsRegistry.FindAppPath("notepad++.exe") IsNot Nothing) Then
               item = New ToolStripMenuItem("Open with Notepad++")
-              AddHandler item.Click, New System.EventHandler(AddressOf buttonLastOpenWithNotepadPlusPlus_Click)
+              AddHandler item.Click, New System.EventHandler(AddressOf buttonOpenWithNotepadPlusPlus_Click)
               item.ShortcutKeys = CType(((Keys.Control) _
                               Or (Keys.P)), Keys)
               Try
@@ -709,7 +709,7 @@ Namespace ___codefort
             End If
 
             item = New ToolStripMenuItem("Hex viewer")
-            AddHandler item.Click, New System.EventHandler(AddressOf buttonOpenLastHexViewer_Click)
+            AddHandler item.Click, New System.EventHandler(AddressOf buttonHexViewer_Click)
             item.ShortcutKeys = CType(((Keys.Control) _
                         Or (Keys.H)), Keys)
             item.Image = resultsListViewImageList.Images(19)
@@ -733,26 +733,26 @@ Namespace ___codefort
           End If
 
           item = New ToolStripMenuItem("Cut (Explorer)")
-          AddHandler item.Click, New System.EventHandler(AddressOf OnCopyFilesClick)
+          AddHandler item.Click, New System.EventHandler(AddressOf OnCutFilesClick)
           item.ShortcutKeys = CType(((Keys.Control) _
                 Or (Keys.X)), Keys)
           menu.Items.Add(item)
 
           item = New ToolStripMenuItem("Copy (Explorer)")
-          AddHandler item.Click, New System.EventHandler(AddressOf OnCopyPathsClick)
+          AddHandler item.Click, New System.EventHandler(AddressOf OnCopyFilesClick)
           item.ShortcutKeys = CType(((Keys.Control) _
                 Or (Keys.C)), Keys)
           menu.Items.Add(item)
 
           If (olvSearchResults.SelectedIndices.Count = 1) Then
             item = New ToolStripMenuItem("Rename")
-            AddHandler item.Click, New System.EventHandler(AddressOf buttonLastRename_Click)
+            AddHandler item.Click, New System.EventHandler(AddressOf buttonRename_Click)
             item.ShortcutKeys = Keys.F2
             menu.Items.Add(item)
           End If
 
           item = New ToolStripMenuItem("Delete")
-          AddHandler item.Click, New System.EventHandler(AddressOf OnRemoveResultsClick)
+          AddHandler item.Click, New System.EventHandler(AddressOf OnDeleteClick)
           item.ShortcutKeys = Keys.Delete
           menu.Items.Add(item)
 
@@ -788,13 +788,13 @@ Namespace ___codefort
 
             .DropDownItems.Add(New ToolStripSeparator())
             subItem = New ToolStripMenuItem("Remove selection from results")
-            AddHandler subItem.Click, AddressOf buttonRemoveNotSelected_Click
+            AddHandler subItem.Click, AddressOf buttonRemoveSelected_Click
             .DropDownItems.Add(subItem)
             menu.Items.Add(item)
             ' "Search with CSearcher" is offered only when no checked item is a file.
             If Matched = 0 Then
               item = New ToolStripMenuItem("Search with CSearcher")
-              AddHandler item.Click, New System.EventHandler(AddressOf buttonSeachWithCSearcher_Click)
+              AddHandler item.Click, New System.EventHandler(AddressOf buttonSearchWithCSearcher_Click)
               item.Image = Icon.ToBitmap()
               menu.Items.Add(item)
             End If

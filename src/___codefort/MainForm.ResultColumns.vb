@@ -137,28 +137,28 @@ Partial Public NotInheritable Class MainForm
         Return AppPathsRegistry.AppPathsSection.SizeToText(DirectCast(value, Long))
     End Function
 
-    Private Shared Function FormatRawCount(value As Object) As String
+    Private Shared Function FormatBytes(value As Object) As String
         If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
             Return ""
         End If
         Return DirectCast(value, Long).ToString()
     End Function
 
-    Private Shared Function FormatTime(value As Object) As String
+    Private Shared Function FormatMegabytes(value As Object) As String
         If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
             Return ""
         End If
         Return AppPathsRegistry.AppPathsSection.TimeToText(DirectCast(value, Long))
     End Function
 
-    Private Shared Function FormatDuration(value As Object) As String
+    Private Shared Function FormatGigabytes(value As Object) As String
         If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
             Return ""
         End If
         Return AppPathsRegistry.AppPathsSection.DurationToText(DirectCast(value, Long))
     End Function
 
-    Private Shared Function FormatVersion(value As Object) As String
+    Private Shared Function FormatKilobytes(value As Object) As String
         If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
             Return ""
         End If
@@ -166,27 +166,27 @@ Partial Public NotInheritable Class MainForm
     End Function
 
     <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)>
-    Public Structure NativeRecord
-        Public StructSize As Integer
-        Public Flags As UInteger
-        Public Handle As IntPtr
+    Public Structure SHELLEXECUTEINFO
+        Public cbSize As Integer
+        Public fMask As UInteger
+        Public hwnd As IntPtr
         <MarshalAs(UnmanagedType.LPTStr)>
-        Public PathName As String
+        Public lpVerb As String
         <MarshalAs(UnmanagedType.LPTStr)>
-        Public DisplayName As String
+        Public lpFile As String
         <MarshalAs(UnmanagedType.LPTStr)>
-        Public TypeName As String
+        Public lpParameters As String
         <MarshalAs(UnmanagedType.LPTStr)>
-        Public Title As String
-        Public Attributes As Integer
-        Public IconHandle As IntPtr
-        Public IconIndex As IntPtr
+        Public lpDirectory As String
+        Public nShow As Integer
+        Public hInstApp As IntPtr
+        Public lpIDList As IntPtr
         <MarshalAs(UnmanagedType.LPTStr)>
-        Public Owner As String
-        Public Reserved1 As IntPtr
-        Public Reserved2 As UInteger
-        Public Reserved3 As IntPtr
-        Public Reserved4 As IntPtr
+        Public lpClass As String
+        Public hkeyClass As IntPtr
+        Public dwHotKey As UInteger
+        Public hIcon As IntPtr
+        Public hProcess As IntPtr
     End Structure
 
 
@@ -194,7 +194,7 @@ Partial Public NotInheritable Class MainForm
     Private Const SW_SHOW As Integer = 5
 
     <DllImport("shell32.dll", CharSet:=CharSet.Auto)>
-    Private Shared Function ShellExecuteEx(ByRef info As NativeRecord) As Boolean
+    Private Shared Function ShellExecuteEx(ByRef info As SHELLEXECUTEINFO) As Boolean
     End Function
     Private Delegate Sub ThreadEndedSyncHandler(e As SyncEventArgs)
 End Class

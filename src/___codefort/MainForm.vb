@@ -70,7 +70,7 @@ Namespace ___codefort
         End Sub
 
         Private Sub OnMainFormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs)
-            ' The flag goes up before the worker is stopped, so NotifySearchProgress stops calling
+            ' The flag goes up before the worker is stopped, so NotifySearchFinished stops calling
             ' Invoke on a form that is closing.
             ClosingPleaseWait = True
             ' The tray icon is hidden before the form goes, so none is left behind at shutdown.
@@ -408,37 +408,37 @@ Namespace ___codefort
                 '_________________ END save last excluded folders ____________________________
 
 
-                Dim asciiEncoding As Encoding = If(asciiRadio.Checked, Encoding.ASCII, Encoding.Unicode)
+                Dim containingEncoding As Encoding = If(asciiRadio.Checked, Encoding.ASCII, Encoding.Unicode)
 
-                Dim asciiEncodingNOT As Encoding = If(notAsciiRadio.Checked, Encoding.ASCII, Encoding.Unicode)
+                Dim notContainingEncoding As Encoding = If(notAsciiRadio.Checked, Encoding.ASCII, Encoding.Unicode)
 
                 'convert units of measurement to bytes
-                Dim coefficient_sizeFrom As Int64 = 0
-                Dim coefficient_sizeTo As Int64 = 9223372036854775807
+                Dim largerThanBytes As Int64 = 0
+                Dim smallerThanBytes As Int64 = Int64.MaxValue
                 Select Case largerThanUnitComboBox.SelectedIndex
                     Case 0
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text)
+                            largerThanBytes = Convert.ToInt64(largerThanTextBox.Text)
                         Catch
                         End Try
                     Case 1
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text) * 1024
+                            largerThanBytes = Convert.ToInt64(largerThanTextBox.Text) * 1024
                         Catch
                         End Try
                     Case 2
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024
+                            largerThanBytes = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024
                         Catch
                         End Try
                     Case 3
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024 * 1024
+                            largerThanBytes = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024 * 1024
                         Catch
                         End Try
                     Case 4
                         Try
-                            coefficient_sizeFrom = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024 * 1024 * 1024
+                            largerThanBytes = Convert.ToInt64(largerThanTextBox.Text) * 1024 * 1024 * 1024 * 1024
                         Catch
                         End Try
                 End Select
@@ -448,15 +448,15 @@ Namespace ___codefort
                 Try
                     Select Case smallerThanUnitComboBox.SelectedIndex
                         Case 0
-                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text)
+                            smallerThanBytes = Convert.ToInt64(smallerThanTextBox.Text)
                         Case 1
-                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text) * 1024
+                            smallerThanBytes = Convert.ToInt64(smallerThanTextBox.Text) * 1024
                         Case 2
-                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024
+                            smallerThanBytes = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024
                         Case 3
-                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024 * 1024
+                            smallerThanBytes = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024 * 1024
                         Case 4
-                            coefficient_sizeTo = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024 * 1024 * 1024
+                            smallerThanBytes = Convert.ToInt64(smallerThanTextBox.Text) * 1024 * 1024 * 1024 * 1024
                     End Select
                 Catch
                 End Try
@@ -508,21 +508,21 @@ Namespace ___codefort
 
                 ' Both show-checkboxes are passed inverted. The many positional arguments must
                 ' stay in the order SearchFilter expects.
-                Dim a_Search As New SearchFilter(searchFolders, IncludeSubDirsCheckbox.Checked, Not m_CheckBoxShowFiles.Checked,
+                Dim searchFilter As New SearchFilter(searchFolders, IncludeSubDirsCheckbox.Checked, Not m_CheckBoxShowFiles.Checked,
                     semicolondelimitedTokens, semicolondelimitedTokensEX, semicolondelimitedTokensF,
                     NewerThanCheckBox.Checked,
                     NewerThanDate.Value, OlderThanCheckBox.Checked, OlderThanDate.Value,
                     newerthanCreatedCheckBox.Checked, newerthanCreatedDate.Value, olderthanCreatedCheckBox.Checked,
                     olderthanCreatedDate.Value, newerthanAccessedCheckBox.Checked, newerthanAccessedDate.Value,
                     olderthanAccessedCheckBox.Checked, olderthanAccessedDate.Value, LargerThanCheckBox.Checked,
-                    coefficient_sizeFrom, SmallerCheckBox.Checked, coefficient_sizeTo, ContainsCheckBox.Checked, containingTextBox.Text,
-                    asciiEncoding, matchCaseCheckBox.Checked, notContainsCheckBox.Checked, notContainingTextBox.Text, asciiEncodingNOT,
+                    largerThanBytes, SmallerCheckBox.Checked, smallerThanBytes, ContainsCheckBox.Checked, containingTextBox.Text,
+                    containingEncoding, matchCaseCheckBox.Checked, notContainsCheckBox.Checked, notContainingTextBox.Text, notContainingEncoding,
                     notMatchCaseCheckBox.Checked, Not m_CheckBoxShowDir.Checked, ComboBoxExtendedSearchPatternMode.SelectedIndex,
                     ComboBoxExcludeNamePatternMode.SelectedIndex, ComboBoxExcludeSubFolderPatternMode.SelectedIndex, maxNumberofResults, maxFolderDepth)
 
                 ' False means a search is already running. The options and history above have been
                 ' saved by then anyway.
-                If SearchWorker.ProcessStart(a_Search) Then
+                If SearchWorker.ProcessStart(searchFilter) Then
 
                     SetSearchingState()
 
@@ -548,7 +548,7 @@ Namespace ___codefort
                             TogglePanel(Me, Nothing)
                         End If
                         If Me.buttonToggleExcludeOptions.ImageIndex = 38 Then
-                            SortPathsCachedByDateDesc(Me, Nothing)
+                            ToggleExcludePanel(Me, Nothing)
                         End If
                     End If
 
@@ -751,7 +751,7 @@ Namespace ___codefort
             Return New ProcessStartInfo("xdg-open", """" & target & """") With {.UseShellExecute = False}
         End Function
 
-        Private Sub OnCopyFilesClick(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnCutFilesClick(ByVal sender As Object, ByVal e As EventArgs)
             Dim dataObj As Collections.Specialized.StringCollection = GetSelectedPaths()
             If dataObj.Count = 0 Then
                 Return
@@ -832,20 +832,20 @@ Namespace ___codefort
             Return files
         End Function
 
-        Private Sub OnCopyPathsClick(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnCopyFilesClick(ByVal sender As Object, ByVal e As EventArgs)
 
             Dim dataObj As Collections.Specialized.StringCollection = GetSelectedPaths()
             If dataObj.Count = 0 Then
                 Return
             End If
 
-            ' No Preferred DropEffect is set here, unlike OnCopyFilesClick, so a paste does not
+            ' No Preferred DropEffect is set here, unlike OnCutFilesClick, so a paste does not
             ' get the move effect.
             Clipboard.SetFileDropList(dataObj)
 
         End Sub
 
-        Private Sub OnRemoveResultsClick(ByVal sender As Object, ByVal e As EventArgs)
+        Private Sub OnDeleteClick(ByVal sender As Object, ByVal e As EventArgs)
             If olvSearchResults.SelectedObjects.Count = 0 Then
                 Return
             End If
@@ -926,7 +926,7 @@ Namespace ___codefort
             OpenSelectedItems(Me, Nothing)
         End Sub
 
-        Private Sub NotifySearchProgress(ByVal FindResults As SyncEventArgs)
+        Private Sub NotifySearchFinished(ByVal FindResults As SyncEventArgs)
             ' Runs on search threads; Invoke blocks until the UI thread has run the handler. Once
             ' closing has begun, progress is dropped instead of being marshalled.
             If Not ClosingPleaseWait Then
