@@ -15,7 +15,7 @@ Namespace ___codefort
         buttonRegexPattern.Enabled = False
         labelMode.Enabled = False
         pbProgressBar.Style = ProgressBarStyle.Marquee
-        pbProgressBar.Text = ("Searching...")
+        pbProgressBar.Text = "Searching..."
         pbProgressBar.ProgressColor = Color.DimGray
         ' The duplicate-name and duplicate-hash filters are cleared along with being disabled, so
         ' none of them is active on the new results.
@@ -84,8 +84,7 @@ Namespace ___codefort
         ' Rounds up to whole kilobytes. For example, 1 byte gives 1 KB, 1024 gives 1 KB, 1025
         ' gives 2 KB, and 0 stays 0 KB.
         Dim b As Long = (a + 1023) >> 10
-        Dim s As String = FormatWithSeparators(b) & " KB"
-        Return s
+        Return FormatWithSeparators(b) & " KB"
       End Function
 
       Public Shared Function FormatWithSeparators(ByVal a As Long) As String
@@ -237,8 +236,7 @@ Namespace ___codefort
 
       Private Shared Function WrapWildcardPatterns(ByVal lines As String()) As List(Of String)
         Dim out_lines As New List(Of String)
-        For Each aux As String In lines
-          Dim line As String = aux
+        For Each line As String In lines
           If (line.Length = 0) Then
             Continue For
           End If
@@ -504,8 +502,6 @@ Namespace ___codefort
       'Context menu on results ListView element----------------------------------------------------------------------
       Private Sub ShowResultsContextMenu(ByVal b As Object, ByVal E As MouseEventArgs)
 
-        Dim psc As Integer = 0
-
         Dim menu As New ContextMenuStrip()
         Dim item As ToolStripMenuItem
         Dim Matched As Integer = 0
@@ -550,7 +546,6 @@ Namespace ___codefort
                   ' A removed item skips the Matched count through Continue For.
                   SyncLock _results
                     _results.Remove(resultInfoItems)
-                    psc += 1
                   End SyncLock
                   IsSomethingDeleted = True
                   Continue For

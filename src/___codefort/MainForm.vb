@@ -26,16 +26,16 @@ Namespace ___codefort
                         Dim hotkeymods As Integer = 0
                         ' Win32 modifier flags: MOD_ALT 1, MOD_CONTROL 2, MOD_SHIFT 4, MOD_WIN 8.
                         ' Ctrl+Shift gives 6.
-                        If (Configuration.Hotkey_CtrlKey) Then hotkeymods += 2
-                        If (Configuration.Hotkey_AltKey) Then hotkeymods += 1
-                        If (Configuration.Hotkey_ShiftKey) Then hotkeymods += 4
-                        If (Configuration.Hotkey_WinKey) Then hotkeymods += 8
+                        If (Configuration.Hotkey_CtrlKey) Then hotkeymods += NativeMethods.HotKeyModifiers.Control
+                        If (Configuration.Hotkey_AltKey) Then hotkeymods += NativeMethods.HotKeyModifiers.Alt
+                        If (Configuration.Hotkey_ShiftKey) Then hotkeymods += NativeMethods.HotKeyModifiers.Shift
+                        If (Configuration.Hotkey_WinKey) Then hotkeymods += NativeMethods.HotKeyModifiers.Win
                         ' KeyCode is an offset from the first virtual-key code of each group. For
                         ' example, type 1 with code 2 gives 67, the C key, and type 3 with code 0
                         ' gives 112, F1.
-                        If (Configuration.Hotkey_KeyType = 1) Then NativeMethods.RegisterHotKey(Handle, hotkeyid, hotkeymods, Configuration.Hotkey_KeyCode + 65) 'A-Z
-                        If (Configuration.Hotkey_KeyType = 2) Then NativeMethods.RegisterHotKey(Handle, hotkeyid, hotkeymods, Configuration.Hotkey_KeyCode + 48) '0-9
-                        If (Configuration.Hotkey_KeyType = 3) Then NativeMethods.RegisterHotKey(Handle, hotkeyid, hotkeymods, Configuration.Hotkey_KeyCode + 112) 'function keys
+                        If (Configuration.Hotkey_KeyType = 1) Then NativeMethods.RegisterHotKey(Handle, hotkeyid, hotkeymods, Configuration.Hotkey_KeyCode + Keys.A) 'A-Z
+                        If (Configuration.Hotkey_KeyType = 2) Then NativeMethods.RegisterHotKey(Handle, hotkeyid, hotkeymods, Configuration.Hotkey_KeyCode + Keys.D0) '0-9
+                        If (Configuration.Hotkey_KeyType = 3) Then NativeMethods.RegisterHotKey(Handle, hotkeyid, hotkeymods, Configuration.Hotkey_KeyCode + Keys.F1) 'function keys
                     End If
                 End If
             End If
@@ -254,64 +254,57 @@ Namespace ___codefort
 
                 'split search patterns by "|"
                 Dim patterns As String = SearchPatternComboBox.Text()
-                Dim semicolonDelimString As String = patterns
-                ' Patterns are split on "|", not on semicolons. Empty pieces are dropped, so
-                ' "*.txt||*.doc" gives two patterns and "" gives none.
-                Dim tokens() As String = semicolonDelimString.Split("|"c)
-                Dim semicolondelimitedTokens As New List(Of String)()
+                ' Empty pieces are dropped, so "*.txt||*.doc" gives two patterns and "" gives none.
+                Dim tokens() As String = patterns.Split("|"c)
+                Dim namePatterns As New List(Of String)()
                 For Each token As String In tokens
-                    Dim semicolondelimitedToken As String = token
-                    If Not semicolondelimitedToken.Length = 0 Then
-                        semicolondelimitedTokens.Add(semicolondelimitedToken)
+                    If Not token.Length = 0 Then
+                        namePatterns.Add(token)
                     End If
                 Next
 
 
                 'exclude files, pattern list
-                Dim semicolonDelimStringEx As String = ExcludeFilesComboBox.Text()
-                Dim tokensEx As String() = semicolonDelimStringEx.Split("|"c)
-                Dim semicolondelimitedTokensEX As New List(Of String)()
+                Dim tokensEx As String() = ExcludeFilesComboBox.Text().Split("|"c)
+                Dim excludeFilePatterns As New List(Of String)()
                 ' Exclusion patterns are collected only when their checkbox is on; otherwise the
                 ' list stays empty.
                 If Me.ExcludeFilesCheckbox.Checked Then
                     For Each tokenEx As String In tokensEx
-                        Dim semicolondelimitedTokenEx As String = tokenEx
-                        If Not semicolondelimitedTokenEx.Length = 0 Then
-                            semicolondelimitedTokensEX.Add(semicolondelimitedTokenEx)
+                        If Not tokenEx.Length = 0 Then
+                            excludeFilePatterns.Add(tokenEx)
                         End If
                     Next
                 End If
 
 
                 'exclude folders, pattern list
-                Dim semicolonDelimStringF As String = ExcludeFoldersComboBox.Text()
-                Dim tokensF As String() = semicolonDelimStringF.Split("|"c)
-                Dim semicolondelimitedTokensF As New List(Of String)()
+                Dim tokensF As String() = ExcludeFoldersComboBox.Text().Split("|"c)
+                Dim excludeFolderPatterns As New List(Of String)()
                 If Me.ExcludeFoldersCheckbox.Checked Then
                     For Each tokenF As String In tokensF
-                        Dim semicolondelimitedTokenF As String = tokenF
-                        If Not semicolondelimitedTokenF.Length = 0 Then
-                            semicolondelimitedTokensF.Add(semicolondelimitedTokenF)
+                        If Not tokenF.Length = 0 Then
+                            excludeFolderPatterns.Add(tokenF)
                         End If
                     Next
                 End If
 
                 ' "*" matches everything, so it replaces all other include patterns.
-                If semicolondelimitedTokens.Contains("*") Then
-                    semicolondelimitedTokens.Clear()
-                    semicolondelimitedTokens.Add("*")
+                If namePatterns.Contains("*") Then
+                    namePatterns.Clear()
+                    namePatterns.Add("*")
                 End If
 
                 ' An empty pattern list falls back to "*", and the box is set to "*" so the
                 ' history below records what was searched.
-                If semicolondelimitedTokens.Count = 0 Then
+                If namePatterns.Count = 0 Then
                     SearchPatternComboBox.Text = "*"
-                    semicolondelimitedTokens.Add("*")
+                    namePatterns.Add("*")
                 End If
 
                 ' Only the literal "*" token is tested, and this happens before the wildcard
                 ' wrapping below. Leaving here skips saving the options and all history updates.
-                If semicolondelimitedTokensEX.Contains("*") Then
+                If excludeFilePatterns.Contains("*") Then
                     'don't search at all !!!
                     MessageBox.Show("Everything is excluded!", "Warning", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                     Exit Sub
@@ -465,17 +458,17 @@ Namespace ___codefort
                 ' Index 0 of a mode box is the wildcard mode. Only then are the tokens passed
                 ' through WrapWildcardPatterns; other modes pass them as typed.
                 If Me.ComboBoxExtendedSearchPatternMode.SelectedIndex = 0 Then
-                    semicolondelimitedTokens = WrapWildcardPatterns(semicolondelimitedTokens.ToArray)
+                    namePatterns = WrapWildcardPatterns(namePatterns.ToArray)
                 End If
 
                 'exclude files
                 If Me.ComboBoxExcludeNamePatternMode.SelectedIndex = 0 Then
-                    semicolondelimitedTokensEX = WrapWildcardPatterns(semicolondelimitedTokensEX.ToArray)
+                    excludeFilePatterns = WrapWildcardPatterns(excludeFilePatterns.ToArray)
                 End If
 
                 'exclude folders
                 If Me.ComboBoxExcludeSubFolderPatternMode.SelectedIndex = 0 Then
-                    semicolondelimitedTokensF = WrapWildcardPatterns(semicolondelimitedTokensF.ToArray)
+                    excludeFolderPatterns = WrapWildcardPatterns(excludeFolderPatterns.ToArray)
                 End If
 
                 ' The search gets its own list, so editing the folder box during a search does not
@@ -509,7 +502,7 @@ Namespace ___codefort
                 ' Both show-checkboxes are passed inverted. The many positional arguments must
                 ' stay in the order SearchFilter expects.
                 Dim searchFilter As New SearchFilter(searchFolders, IncludeSubDirsCheckbox.Checked, Not m_CheckBoxShowFiles.Checked,
-                    semicolondelimitedTokens, semicolondelimitedTokensEX, semicolondelimitedTokensF,
+                    namePatterns, excludeFilePatterns, excludeFolderPatterns,
                     NewerThanCheckBox.Checked,
                     NewerThanDate.Value, OlderThanCheckBox.Checked, OlderThanDate.Value,
                     newerthanCreatedCheckBox.Checked, newerthanCreatedDate.Value, olderthanCreatedCheckBox.Checked,
