@@ -97,7 +97,7 @@ Public NotInheritable Class NetApi
     ''' </summary>
     <DllImport("Netapi32", EntryPoint:="NetServerEnum", CharSet:=CharSet.Auto, SetLastError:=True),
      SuppressUnmanagedCodeSecurity()>
-    Public Shared Function NetServerEnum(ServerNane As String, dwLevel As Integer, ByRef pBuf As IntPtr,
+    Public Shared Function NetServerEnum(serverName As String, dwLevel As Integer, ByRef pBuf As IntPtr,
                                          dwPrefMaxLen As Integer, <Out()> ByRef dwEntriesRead As Integer,
                                          <Out()> ByRef dwTotalEntries As Integer, dwServerType As Integer,
                                          domain As String, <Out()> ByRef dwResumeHandle As Integer) As Integer

@@ -116,13 +116,13 @@ Public Class ResultsFileTests
     Public Sub ChartAggregatorGivesTheLargestItemsLargestFirst()
         Dim aggregator As New ResultAggregator(3)
         For Each size As Long In {5, 40, -1, 7, 300, 12}
-            aggregator.gx(New CSearcher.ResultInfo() With {.Name = "f" & size, .Folder = "/x", .Size = size})
+            aggregator.Add(New CSearcher.ResultInfo() With {.Name = "f" & size, .Folder = "/x", .Size = size})
         Next
-        Dim largest As List(Of CSearcher.ResultInfo) = aggregator.ho()
+        Dim largest As List(Of CSearcher.ResultInfo) = aggregator.Largest()
         Assert.Equal({"f300", "f40", "f12"}, largest.Select(Function(r) r.Name).ToArray())
         ' The chart's click handler reverses the list it gets; the next call is not affected.
         largest.Reverse()
-        Assert.Equal("f300", aggregator.ho()(0).Name)
+        Assert.Equal("f300", aggregator.Largest()(0).Name)
     End Sub
 
     <Fact>

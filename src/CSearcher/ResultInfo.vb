@@ -3,7 +3,7 @@ Namespace CSearcher
 ''' Restrictions to select results
 ''' </summary>
 <Xml.Serialization.XmlType("Restritions")>
-Public NotInheritable Class Restritions
+Public NotInheritable Class Restrictions
     ''' <summary>
     ''' Public fields are what XmlSerializer writes and reads. Text fields start as empty strings,
     ''' so a new instance never holds Nothing text.

@@ -28,7 +28,7 @@ Public Module AppPathsRegistry
         Return System.IO.Path.GetExtension(fileName)
     End Function
 
-    Public NotInheritable Class AppPathsSection
+    Public NotInheritable Class SizeFormatter
         ''' <summary>
         ''' The size in the largest unit that keeps it at 1 or more, e.g. 1536 gives "1.50 KB".
         ''' </summary>
@@ -44,11 +44,11 @@ Public Module AppPathsRegistry
             Return value.ToString("0.00") & " " & units(unit)
         End Function
 
-        Public Shared Function TimeToText(ByVal size As Long) As String
+        Public Shared Function MegabytesToText(ByVal size As Long) As String
             Return (size / 1048576.0).ToString("0.00") & " MB"
         End Function
 
-        Public Shared Function DurationToText(ByVal size As Long) As String
+        Public Shared Function GigabytesToText(ByVal size As Long) As String
             Return (size / 1073741824.0).ToString("0.00") & " GB"
         End Function
     End Class

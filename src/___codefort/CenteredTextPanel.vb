@@ -7,9 +7,9 @@ Partial Public NotInheritable Class CenteredTextPanel
     InitializeComponent()
   End Sub
 
-  Private m_color1 As Color
-  Private m_color2 As Color
-  Private m_gradient As Single
+  Private m_gradientColor As Color
+  Private m_borderColor As Color
+  Private m_borderWidth As Single
   Private drawFoot As Font = New Font("Arial", 10)
   Private drawBrush As SolidBrush = New SolidBrush(Color.Black)
   Private footText As String
@@ -26,20 +26,20 @@ Partial Public NotInheritable Class CenteredTextPanel
   ''' </summary>
   Public Property PaintGradientColor As Color
     Get
-      Return m_color1
+      Return m_gradientColor
     End Get
     Set(value As Color)
-      m_color1 = value
+      m_gradientColor = value
       Invalidate()
     End Set
   End Property
 
   Public Property PaintBorderColor As Color
     Get
-      Return m_color2
+      Return m_borderColor
     End Get
     Set(value As Color)
-      m_color2 = value
+      m_borderColor = value
       Invalidate()
     End Set
   End Property
@@ -49,10 +49,10 @@ Partial Public NotInheritable Class CenteredTextPanel
   ''' </summary>
   Public Property PaintBorder As Single
     Get
-      Return m_gradient
+      Return m_borderWidth
     End Get
     Set(value As Single)
-      m_gradient = value
+      m_borderWidth = value
       Invalidate()
     End Set
   End Property
@@ -70,11 +70,11 @@ Partial Public NotInheritable Class CenteredTextPanel
   Protected Overrides Sub OnPaintBackground(e As PaintEventArgs)
     MyBase.OnPaintBackground(e)
     If Width <= 0 OrElse Height <= 0 Then Return
-    Using brush As New Drawing2D.LinearGradientBrush(ClientRectangle, m_color1, Color.White, Drawing2D.LinearGradientMode.Vertical)
+    Using brush As New Drawing2D.LinearGradientBrush(ClientRectangle, m_gradientColor, Color.White, Drawing2D.LinearGradientMode.Vertical)
       e.Graphics.FillRectangle(brush, ClientRectangle)
     End Using
-    If m_gradient > 0 Then
-      Using pen As New Pen(m_color2, m_gradient)
+    If m_borderWidth > 0 Then
+      Using pen As New Pen(m_borderColor, m_borderWidth)
         e.Graphics.DrawRectangle(pen, 0, 0, Width - 1, Height - 1)
       End Using
     End If
@@ -87,7 +87,7 @@ Partial Public NotInheritable Class CenteredTextPanel
 
     ' Only horizontal centering is set; the text stays at the top of the panel.
     sf.Alignment = StringAlignment.Center
-    Dim r As Rectangle = New Rectangle(0, 0, Me.Width, Me.Height) ' eoriskw to orio
+    Dim r As Rectangle = New Rectangle(0, 0, Me.Width, Me.Height)
 
     ' This uses the control's Font, not drawFoot.
     pe.Graphics.DrawString(footText, Font, drawBrush, r, sf)

@@ -4,7 +4,7 @@ Imports System.Threading
 Namespace ___codefort
     ''' <summary>
     ''' Deletes the shared Items list on a worker thread and collects the successes in DeletedItems.
-    ''' DeleteFiles False passes each path to FileAttributeHelper.DeleteObject. DeleteFiles True
+    ''' DeleteFiles False passes each path to ShellFileOperation.DeleteObject. DeleteFiles True
     ''' deletes directly and offers a retry on errors.
     ''' </summary>
     Public NotInheritable Class DeleteForm
@@ -44,13 +44,13 @@ Namespace ___codefort
             StopRequested = False
             ' This bar counts objects, not bytes.
             Me.statusProgressBarHN1.Maximum = Items.Count
-            Dim th As New Thread(AddressOf statistics)
+            Dim th As New Thread(AddressOf DeleteItems)
             th.Start()
 
 
         End Sub
 
-        Private Shared Sub statistics()
+        Private Shared Sub DeleteItems()
             IsWorking = True
 
             Stopwatch = System.Diagnostics.Stopwatch.StartNew()
@@ -72,11 +72,11 @@ Namespace ___codefort
                         If SilentMode Then
                             ' FOF_SILENT is added only in silent mode. Both calls pass
                             ' FOF_NOCONFIRMATION.
-                            If FileAttributeHelper.DeleteObject(obj.Path, FileAttributeHelper.FileAttributeFlags.FOF_SILENT Or FileAttributeHelper.FileAttributeFlags.FOF_NOCONFIRMATION) Then
+                            If ShellFileOperation.DeleteObject(obj.Path, ShellFileOperation.FileOperationFlags.FOF_SILENT Or ShellFileOperation.FileOperationFlags.FOF_NOCONFIRMATION) Then
                                 DeletedItems.Add(obj)
                             End If
                         Else
-                            If FileAttributeHelper.DeleteObject(obj.Path, FileAttributeHelper.FileAttributeFlags.FOF_NOCONFIRMATION) Then
+                            If ShellFileOperation.DeleteObject(obj.Path, ShellFileOperation.FileOperationFlags.FOF_NOCONFIRMATION) Then
                                 DeletedItems.Add(obj)
                             End If
                         End If

@@ -14,7 +14,7 @@ Namespace ___codefort
         Public Shared StopRequested As Boolean = False
         Public Shared IsWorking As Boolean = False
         Public Shared UserCancelled As Boolean = False
-        Private Shared _objectsCreated As Integer
+        Private Shared _objectsProcessed As Integer
         Private Shared _fileName As String
         Private Shared _fileSize As Long
         Private Shared _currentFileLength As Long
@@ -22,7 +22,7 @@ Namespace ___codefort
         ''' This is one day. Remaining times below it print as hh:mm:ss; longer ones also print the
         ''' day count.
         ''' </summary>
-        Private Shared _limitDateBest As New TimeSpan(1, 0, 0, 0)
+        Private Shared _oneDay As New TimeSpan(1, 0, 0, 0)
 
         Public Shared CurrentFileBytesRead As Long = 0
         Public Shared TotalBytesRead As Long
@@ -42,7 +42,7 @@ Namespace ___codefort
             ComputedHashes.Clear()
             TotalBytesRead = 0
             CurrentFileBytesRead = 0
-            _objectsCreated = 0
+            _objectsProcessed = 0
 
             Dim size As Long = 0
             For Each res As CSearcher.ResultInfo In Results
@@ -52,8 +52,8 @@ Namespace ___codefort
             ' Maximum of 3, and under 1 MiB in total the Maximum is 0.
             Me.statusProgressBarHN2.Maximum = Convert.ToInt32(size \ 1048576)
 
-            Me.label_BigDelete.Text = "Processing " & Results.Count & " files (" & AppPathsRegistry.AppPathsSection.SizeToText(size) & ")"
-            Dim th As New Thread(AddressOf explore)
+            Me.label_BigDelete.Text = "Processing " & Results.Count & " files (" & AppPathsRegistry.SizeFormatter.SizeToText(size) & ")"
+            Dim th As New Thread(AddressOf HashResults)
             th.Start()
 
         End Sub
@@ -62,7 +62,7 @@ Namespace ___codefort
         ''' IsWorking is set here on the worker. The timer closes the window whenever it reads
         ''' False.
         ''' </summary>
-        Private Shared Sub explore()
+        Private Shared Sub HashResults()
             IsWorking = True
 
             Stopwatch = System.Diagnostics.Stopwatch.StartNew()
@@ -75,10 +75,10 @@ Namespace ___codefort
 
                 ' After a stop mid-file, item.MD5 keeps its previous value, and that value is
                 ' still added below.
-                md5(item)
+                ComputeMd5(item)
                 ComputedHashes.Add(item.MD5)
 
-                _objectsCreated += 1
+                _objectsProcessed += 1
 
 
             Next
@@ -89,7 +89,7 @@ Namespace ___codefort
         ''' <summary>
         ''' Hashes in 1 MiB blocks. Entries with a negative Size are left untouched.
         ''' </summary>
-        Private Shared Sub md5(ByVal item As CSearcher.ResultInfo)
+        Private Shared Sub ComputeMd5(ByVal item As CSearcher.ResultInfo)
             If item.Size < 0 Then
                 Return
             End If
@@ -181,8 +181,8 @@ Namespace ___codefort
             Try
 
                 Me.label1.Text = "Current file: " & _fileName
-                Me.label_objsDeleted.Text = "Objects processed: " & _objectsCreated.ToString
-                Me.label_objsRemaining.Text = "Objects remaining:  " & (Results.Count - _objectsCreated).ToString
+                Me.label_objsDeleted.Text = "Objects processed: " & _objectsProcessed.ToString
+                Me.label_objsRemaining.Text = "Objects remaining:  " & (Results.Count - _objectsProcessed).ToString
 
                 Me.label_Timeelapsed.Text = "Time elapsed:   " & String.Format("{0:D2}:{1:D2}:{2:D2}", Stopwatch.Elapsed.Hours, Stopwatch.Elapsed.Minutes, Stopwatch.Elapsed.Seconds)
 
@@ -195,14 +195,14 @@ Namespace ___codefort
                     Dim val As Int64 = Convert.ToInt64(statusProgressBarHN2.Maximum) * Convert.ToInt64(Stopwatch.Elapsed.TotalSeconds) \ Convert.ToInt64(statusProgressBarHN2.Value)
                     Dim remaining As New TimeSpan(0, 0, Convert.ToInt32(val) - Convert.ToInt32(Stopwatch.Elapsed.TotalSeconds))
 
-                    If remaining < _limitDateBest Then
+                    If remaining < _oneDay Then
                         Me.label_Timeremaining.Text = "Time remaining: " & String.Format("{0:D2}:{1:D2}:{2:D2}", remaining.Hours, remaining.Minutes, remaining.Seconds)
                     Else
                         Me.label_Timeremaining.Text = "Time remaining: " & String.Format("{0:D2}.:{1:D2}:{2:D2}:{3:D2}", remaining.Days, remaining.Hours, remaining.Minutes, remaining.Seconds)
                     End If
                 End If
 
-                Me.label_CurrentFileSize.Text = "Current file size: " & AppPathsRegistry.AppPathsSection.SizeToText(_fileSize)
+                Me.label_CurrentFileSize.Text = "Current file size: " & AppPathsRegistry.SizeFormatter.SizeToText(_fileSize)
 
                 ' The current-file bar also counts whole MiB, so a file under 1 MiB gives a
                 ' Maximum of 0; its percentage is counted in bytes.

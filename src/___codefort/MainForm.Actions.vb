@@ -132,11 +132,11 @@ Namespace ___codefort
             If SearchWorker.Paused Then
                 searchStopwatch.Stop()
                 pauseMenuItem.Text = " Resume"
-                ShellNative.SetProgressState(Handle, ShellNative.ShellFlags.Paused)
+                TaskbarProgress.SetProgressState(Handle, TaskbarProgress.ProgressState.Paused)
             Else
                 searchStopwatch.Start()
                 pauseMenuItem.Text = " Pause"
-                ShellNative.SetProgressState(Handle, ShellNative.ShellFlags.Indeterminate)
+                TaskbarProgress.SetProgressState(Handle, TaskbarProgress.ProgressState.Indeterminate)
             End If
         End Sub
 

@@ -10,7 +10,7 @@ Namespace ___codefort
       Private Sub SetSearchingState()
         ' Every input that shapes the query is disabled and the Stop button is enabled instead of
         ' Search. The disabled Search button is what OnBeforeSorting and OnColumnClick check.
-        ShellNative.SetProgressState(Handle, ShellNative.ShellFlags.Indeterminate)
+        TaskbarProgress.SetProgressState(Handle, TaskbarProgress.ProgressState.Indeterminate)
         ComboBoxExtendedSearchPatternMode.Enabled = False
         buttonRegexPattern.Enabled = False
         labelMode.Enabled = False
@@ -458,7 +458,7 @@ Namespace ___codefort
             End If
           Next
 
-          _statusText.Append(", Size: " & AppPathsRegistry.AppPathsSection.SizeToText(_selectedSize))
+          _statusText.Append(", Size: " & AppPathsRegistry.SizeFormatter.SizeToText(_selectedSize))
         Else
           copyNameMenuItem.Enabled = False
           copyPathMenuItem.Enabled = False
@@ -540,7 +540,7 @@ Namespace ___codefort
                 Exit Sub
               End If
               If (resultInfoItems.isfile) Then
-                If (Bootstrap.FileExists(resultInfoItems.Path)) Then
+                If (ShellPath.FileExists(resultInfoItems.Path)) Then
                 Else
                   ' _results is locked during removal because other code also synchronises on it.
                   ' A removed item skips the Matched count through Continue For.

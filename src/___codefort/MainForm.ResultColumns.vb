@@ -134,7 +134,7 @@ Partial Public NotInheritable Class MainForm
         If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
             Return ""
         End If
-        Return AppPathsRegistry.AppPathsSection.SizeToText(DirectCast(value, Long))
+        Return AppPathsRegistry.SizeFormatter.SizeToText(DirectCast(value, Long))
     End Function
 
     Private Shared Function FormatBytes(value As Object) As String
@@ -148,14 +148,14 @@ Partial Public NotInheritable Class MainForm
         If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
             Return ""
         End If
-        Return AppPathsRegistry.AppPathsSection.TimeToText(DirectCast(value, Long))
+        Return AppPathsRegistry.SizeFormatter.MegabytesToText(DirectCast(value, Long))
     End Function
 
     Private Shared Function FormatGigabytes(value As Object) As String
         If value Is Nothing OrElse DirectCast(value, Long) = -1L Then
             Return ""
         End If
-        Return AppPathsRegistry.AppPathsSection.DurationToText(DirectCast(value, Long))
+        Return AppPathsRegistry.SizeFormatter.GigabytesToText(DirectCast(value, Long))
     End Function
 
     Private Shared Function FormatKilobytes(value As Object) As String

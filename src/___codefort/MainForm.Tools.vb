@@ -131,7 +131,7 @@ Namespace ___codefort
         End Sub
 
         Friend Sub SaveRestrictions(ByVal path As String)
-            Dim r As New Restritions()
+            Dim r As New Restrictions()
             r.ContainingChecked = ContainsCheckBox.Checked
             r.AsciiChecked = asciiRadio.Checked
             r.UnicodeChecked = unicodeRadio.Checked
@@ -169,7 +169,7 @@ Namespace ___codefort
 
         Friend Sub LoadRestrictions(ByVal path As String)
             Try
-                Dim r As Restritions = ReadXml(Of Restritions)(path)
+                Dim r As Restrictions = ReadXml(Of Restrictions)(path)
                 ContainsCheckBox.Checked = r.ContainingChecked
                 asciiRadio.Checked = r.AsciiChecked
                 unicodeRadio.Checked = r.UnicodeChecked

@@ -968,7 +968,7 @@ Namespace ___codefort
             labelCreated.Enabled = True
             labelAccessed.Enabled = True
 
-            ShellNative.SetProgressState(Me.Handle, ShellNative.ShellFlags.NoProgress)
+            TaskbarProgress.SetProgressState(Me.Handle, TaskbarProgress.ProgressState.NoProgress)
 
             pbProgressBar.Style = ProgressBarStyle.Blocks
             ' abort tells a stopped search from one that ran to the end, and the progress text and

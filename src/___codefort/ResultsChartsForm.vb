@@ -123,7 +123,7 @@ Namespace ___codefort
                 End If
                 ' Converts to the chosen unit with two decimals. For example, 1610612736 bytes in
                 ' GB gives 1.5.
-                dr1("Size") = Math.Round(Convert.ToDouble(Convert.ToDouble(kvp.Value) / Convert.ToDouble(_unitSize)), 2)
+                dr1("Size") = Math.Round(Convert.ToDouble(kvp.Value) / Convert.ToDouble(_unitSize), 2)
                 dt1.Rows.Add(dr1)
 
                 itemCount -= 1
@@ -247,7 +247,7 @@ Namespace ___codefort
             label1_Files.Text = "Files: " + (Results.Count - _folderCount).ToString
             label_Folders.Text = "Folders: " + _folderCount.ToString
             label_LongPaths.Text = "Long path names: " + _longPathCount.ToString
-            label_TotalSize.Text = "Total Size: " + AppPathsRegistry.AppPathsSection.SizeToText(_totalSize)
+            label_TotalSize.Text = "Total Size: " + AppPathsRegistry.SizeFormatter.SizeToText(_totalSize)
 
         End Sub
         Private Sub ShowLargestItems(itemCount As Integer)
@@ -258,7 +258,7 @@ Namespace ___codefort
 
             'Total size sum:
             For i As Integer = 0 To Results.Count - 1
-                _aggregator.gx(Results(i))
+                _aggregator.Add(Results(i))
 
                 ' Folders hold -1 as their size, which adds nothing to the total.
                 _totalSize += Math.Max(Results(i).Size, 0)
@@ -268,7 +268,7 @@ Namespace ___codefort
             Next
 
             ' The unit is picked from the first item in the same list that gets charted below.
-            Dim fi = _aggregator.ho()(0)
+            Dim fi = _aggregator.Largest()(0)
             If fi.Size < 1099511627776 Then
                 _unitName = "GB" : _unitSize = 1073741824
             End If
@@ -313,7 +313,7 @@ Namespace ___codefort
 
             dt1.Columns.Add(dc1)
 
-            For Each fiX As ResultInfo In _aggregator.ho()
+            For Each fiX As ResultInfo In _aggregator.Largest()
                 dr1 = dt1.NewRow
 
                 If fiX.Name.Length < 50 Then
@@ -321,7 +321,7 @@ Namespace ___codefort
                 Else
                     dr1("Name") = fiX.Name.Substring(0, 50) + "..."
                 End If
-                dr1("Size") = Math.Round(Convert.ToDouble(Convert.ToDouble(fiX.Size) / Convert.ToDouble(_unitSize)), 2)
+                dr1("Size") = Math.Round(Convert.ToDouble(fiX.Size) / Convert.ToDouble(_unitSize), 2)
                 dr1("Files") = "-1"
                 ' The full path is kept in its own column. Name may have been cut to 50
                 ' characters.
@@ -377,7 +377,7 @@ Namespace ___codefort
             Try
                 Dim result As HitTestResult = chart1.HitTest(e.X, e.Y)
                 Dim pointIndex As Integer = result.PointIndex
-                Dim ll As List(Of ResultInfo) = _aggregator.ho()
+                Dim ll As List(Of ResultInfo) = _aggregator.Largest()
                 ll.Reverse()
 
                 Dim f As New FileInfoForm
@@ -390,7 +390,7 @@ Namespace ___codefort
             Catch
                 Dim result2 As HitTestResult = chart1.HitTest(e.X, e.Y)
                 Dim j As Integer = result2.PointIndex
-                Dim ll As List(Of ResultInfo) = _aggregator.ho()
+                Dim ll As List(Of ResultInfo) = _aggregator.Largest()
                 ll.Reverse()
                 Try
                     Dim f2 As New FileInfoForm
@@ -438,14 +438,14 @@ Namespace ___codefort
             _count = count
         End Sub
 
-        Public Sub gx(ByVal item As ResultInfo)
+        Public Sub Add(ByVal item As ResultInfo)
             _items.Add(item)
         End Sub
 
         ''' <summary>
         ''' A new list of at most count items, largest first.
         ''' </summary>
-        Public Function ho() As List(Of ResultInfo)
+        Public Function Largest() As List(Of ResultInfo)
             Return _items.OrderByDescending(Function(r) r.Size).Take(_count).ToList()
         End Function
     End Class

@@ -134,9 +134,9 @@ Namespace ___codefort
                                 If depth < limit AndAlso (e.Attributes And FileAttributes.ReparsePoint) = 0 Then
                                     subs.Add(Path.Combine(folder, e.Name))
                                 End If
-                                If f.m_showDirs OrElse sizeOn OrElse contentOn Then Continue For
+                                If f.m_hideDirs OrElse sizeOn OrElse contentOn Then Continue For
                             Else
-                                If f.m_showFiles OrElse AnyMatch(exFiles, e.Name) Then Continue For
+                                If f.m_hideFiles OrElse AnyMatch(exFiles, e.Name) Then Continue For
                                 len = DirectCast(e, FileInfo).Length
                                 If f.m_largerThanChecked AndAlso Not len > f.m_largerThan Then Continue For
                                 If f.m_smallerThanChecked AndAlso Not len < f.m_smallerThan Then Continue For
@@ -296,8 +296,8 @@ Namespace ___codefort
     Public NotInheritable Class SearchFilter
         Friend m_searchDirs As List(Of String)
         Friend m_includeSubDirs As Boolean
-        Friend m_showDirs As Boolean
-        Friend m_showFiles As Boolean
+        Friend m_hideDirs As Boolean
+        Friend m_hideFiles As Boolean
         Friend m_fileNames As List(Of String)
         Friend m_excludeNames As List(Of String)
         Friend m_excludeSubfolderNames As List(Of String)
@@ -332,13 +332,13 @@ Namespace ___codefort
         Friend m_maxDepth As Integer
 
         ''' <summary>
-        ''' Parameter order differs from field order: showfiles comes third and showdir comes after
+        ''' Parameter order differs from field order: hideFiles comes third and hideDirs comes after
         ''' the not-containing group. Positional callers must follow this order, because swapping
         ''' two Booleans still compiles.
         ''' </summary>
         Public Sub New(ByVal searchDir As List(Of String), _
                        ByVal includeSubDirsChecked As Boolean, _
-                       ByVal showfiles As Boolean, _
+                       ByVal hideFiles As Boolean, _
                        ByVal fileNames As List(Of String), _
                        ByVal ExcludeNames As List(Of String), _
                        ByVal ExcludesubfolderNames As List(Of String), _
@@ -366,7 +366,7 @@ Namespace ___codefort
                        ByVal notcontainingText As String, _
                        ByVal notencoding As Encoding, _
                        ByVal notcontainingCase As Boolean, _
-                       ByVal showdir As Boolean, _
+                       ByVal hideDirs As Boolean, _
                        ByVal fileNamesMode As Integer, _
                        ByVal excludeNamesMode As Integer, _
                        ByVal excludesubfolderNamesMode As Integer, _
@@ -378,8 +378,8 @@ Namespace ___codefort
             ' them show up here.
             Me.m_searchDirs = searchDir
             Me.m_includeSubDirs = includeSubDirsChecked
-            Me.m_showDirs = showdir
-            Me.m_showFiles = showfiles
+            Me.m_hideDirs = hideDirs
+            Me.m_hideFiles = hideFiles
             Me.m_fileNames = fileNames
             Me.m_excludeNames = ExcludeNames
             Me.m_excludeSubfolderNames = ExcludesubfolderNames

@@ -43,8 +43,8 @@ Namespace ___codefort
     ''' The search's progress on the taskbar button (ITaskbarList3). Where the shell has no
     ''' taskbar object, nothing is shown.
     ''' </summary>
-    Public NotInheritable Class ShellNative
-        Public Enum ShellFlags
+    Public NotInheritable Class TaskbarProgress
+        Public Enum ProgressState
             NoProgress = 0
             Indeterminate = &H1
             Normal = &H2
@@ -62,7 +62,7 @@ Namespace ___codefort
             Sub SetActiveAlt(ByVal hwnd As IntPtr)
             Sub MarkFullscreenWindow(ByVal hwnd As IntPtr, ByVal fullscreen As Boolean)
             Sub SetProgressValue(ByVal hwnd As IntPtr, ByVal completed As ULong, ByVal total As ULong)
-            Sub SetProgressState(ByVal hwnd As IntPtr, ByVal flags As ShellFlags)
+            Sub SetProgressState(ByVal hwnd As IntPtr, ByVal flags As ProgressState)
         End Interface
 
         <Runtime.InteropServices.DllImport("ole32.dll")>
@@ -72,7 +72,7 @@ Namespace ___codefort
         Private Const CLSCTX_INPROC_SERVER As Integer = 1
         Private Shared _taskbar As ITaskbarList3
 
-        Public Shared Sub SetProgressState(ByVal handle As IntPtr, ByVal state As ShellFlags)
+        Public Shared Sub SetProgressState(ByVal handle As IntPtr, ByVal state As ProgressState)
             Try
                 If _taskbar Is Nothing Then
                     Dim clsid As New Guid("56FDF344-FD6D-11d0-958A-006097C9A090")
@@ -112,7 +112,7 @@ Namespace ___codefort
         End Function
     End Class
 
-    Public Module Bootstrap
+    Public Module ShellPath
         Public Function FileExists(ByVal path As String) As Boolean
             Return NativeMethods.PathFileExists(New Text.StringBuilder(path))
         End Function
@@ -135,9 +135,9 @@ Namespace ___codefort
     ''' <summary>
     ''' Sends a file or folder to the recycle bin through the shell's file operation.
     ''' </summary>
-    Public NotInheritable Class FileAttributeHelper
+    Public NotInheritable Class ShellFileOperation
         <Flags()>
-        Public Enum FileAttributeFlags As UShort
+        Public Enum FileOperationFlags As UShort
             FOF_SILENT = &H4
             FOF_NOCONFIRMATION = &H10
             FOF_ALLOWUNDO = &H40
@@ -162,11 +162,11 @@ Namespace ___codefort
 
         Private Const FO_DELETE As UInteger = 3
 
-        Public Shared Function DeleteObject(ByVal path As String, ByVal flags As FileAttributeFlags) As Boolean
+        Public Shared Function DeleteObject(ByVal path As String, ByVal flags As FileOperationFlags) As Boolean
             Dim op As New SHFILEOPSTRUCT()
             op.wFunc = FO_DELETE
             op.pFrom = path & vbNullChar & vbNullChar
-            op.fFlags = CUShort(flags Or FileAttributeFlags.FOF_ALLOWUNDO)
+            op.fFlags = CUShort(flags Or FileOperationFlags.FOF_ALLOWUNDO)
             Return SHFileOperation(op) = 0 AndAlso Not op.fAnyOperationsAborted
         End Function
     End Class

@@ -33,8 +33,6 @@ Public NotInheritable Class UpdateDialog
                 Dim newestversion As String = wc.DownloadString("http://updates.example/Repository/csearcher/lastversion.txt")
                 Dim lines As String() = newestversion.Split(New String() {Environment.NewLine}, StringSplitOptions.None)
                 Dim curversion As String() = getCSearcherversion()
-                Dim currversion As String = curversion(1).Replace(".", "")
-                Dim updateversion As String = lines(0).Replace(".", "")
                 ' The label text already ends in "version: ", so the number is appended.
                 Me.label2.Text += lines(0)
                 ' Split keeps empty entries, so a trailing newline adds a bare "-> " line.
