@@ -652,8 +652,7 @@ Namespace ___codefort
           menu.Items.Add(New ToolStripSeparator())
           item = New ToolStripMenuItem("Open parent folder")
           AddHandler item.Click, New System.EventHandler(AddressOf OpenParentFolder)
-          item.ShortcutKeys = CType(((Keys.Control) _
-                Or (Keys.Enter)), Keys)
+          item.ShortcutKeys = Keys.Control Or Keys.Enter
           ' If the system folder icon cannot be loaded, a built-in image from the list is used
           ' instead.
           Try
@@ -677,8 +676,7 @@ Namespace ___codefort
             If IO.File.Exists(System.Environment.GetEnvironmentVariable("windir") & "\system32\notepad.exe") Then
               item = New ToolStripMenuItem("Open with Notepad")
               AddHandler item.Click, New System.EventHandler(AddressOf buttonOpenWithNotepad_Click)
-              item.ShortcutKeys = CType(((Keys.Control) _
-                              Or (Keys.N)), Keys)
+              item.ShortcutKeys = Keys.Control Or Keys.N
               Try
                 item.Image = Drawing.Icon.ExtractAssociatedIcon(System.Environment.GetEnvironmentVariable("windir") & "\system32\notepad.exe").ToBitmap()
               Catch
@@ -692,8 +690,7 @@ Namespace ___codefort
             If (AppPathsRegistry.FindAppPath("notepad++.exe") IsNot Nothing) Then
               item = New ToolStripMenuItem("Open with Notepad++")
               AddHandler item.Click, New System.EventHandler(AddressOf buttonOpenWithNotepadPlusPlus_Click)
-              item.ShortcutKeys = CType(((Keys.Control) _
-                              Or (Keys.P)), Keys)
+              item.ShortcutKeys = Keys.Control Or Keys.P
               Try
                 item.Image = Drawing.Icon.ExtractAssociatedIcon(AppPathsRegistry.FindAppPath("notepad++.exe")).ToBitmap()
               Catch
@@ -705,8 +702,7 @@ Namespace ___codefort
 
             item = New ToolStripMenuItem("Hex viewer")
             AddHandler item.Click, New System.EventHandler(AddressOf buttonHexViewer_Click)
-            item.ShortcutKeys = CType(((Keys.Control) _
-                        Or (Keys.H)), Keys)
+            item.ShortcutKeys = Keys.Control Or Keys.H
             item.Image = resultsListViewImageList.Images(19)
             menu.Items.Add(item)
 
@@ -719,8 +715,7 @@ Namespace ___codefort
             End If
 
             AddHandler item.Click, New System.EventHandler(AddressOf buttonCalculateMD5_Click)
-            item.ShortcutKeys = CType(((Keys.Control) _
-                        Or (Keys.M)), Keys)
+            item.ShortcutKeys = Keys.Control Or Keys.M
             item.Image = resultsListViewImageList.Images(20)
             menu.Items.Add(item)
 
@@ -729,14 +724,12 @@ Namespace ___codefort
 
           item = New ToolStripMenuItem("Cut (Explorer)")
           AddHandler item.Click, New System.EventHandler(AddressOf OnCutFilesClick)
-          item.ShortcutKeys = CType(((Keys.Control) _
-                Or (Keys.X)), Keys)
+          item.ShortcutKeys = Keys.Control Or Keys.X
           menu.Items.Add(item)
 
           item = New ToolStripMenuItem("Copy (Explorer)")
           AddHandler item.Click, New System.EventHandler(AddressOf OnCopyFilesClick)
-          item.ShortcutKeys = CType(((Keys.Control) _
-                Or (Keys.C)), Keys)
+          item.ShortcutKeys = Keys.Control Or Keys.C
           menu.Items.Add(item)
 
           If (olvSearchResults.SelectedIndices.Count = 1) Then
@@ -758,25 +751,25 @@ Namespace ___codefort
             Dim subItem As ToolStripMenuItem
 
             subItem = New ToolStripMenuItem("Copy Name from result")
-            subItem.ShortcutKeys = CType(Keys.Alt Or Keys.N, Keys)
+            subItem.ShortcutKeys = Keys.Alt Or Keys.N
             subItem.Image = Me.resultsListViewImageList.Images(31)
             AddHandler subItem.Click, AddressOf buttonCopyName_Click
             .DropDownItems.Add(subItem)
 
             subItem = New ToolStripMenuItem("Copy Full Path from result")
-            subItem.ShortcutKeys = CType(Keys.Alt Or Keys.P, Keys)
+            subItem.ShortcutKeys = Keys.Alt Or Keys.P
             subItem.Image = Me.resultsListViewImageList.Images(32)
             AddHandler subItem.Click, AddressOf buttonCopyFullPath_Click
             .DropDownItems.Add(subItem)
 
             subItem = New ToolStripMenuItem("Copy Folder from result")
-            subItem.ShortcutKeys = CType(Keys.Alt Or Keys.F, Keys)
+            subItem.ShortcutKeys = Keys.Alt Or Keys.F
             subItem.Image = Me.resultsListViewImageList.Images(32)
             AddHandler subItem.Click, AddressOf buttonCopyFolder_Click
             .DropDownItems.Add(subItem)
 
             subItem = New ToolStripMenuItem("Copy MD5 from result")
-            subItem.ShortcutKeys = CType(Keys.Alt Or Keys.M, Keys)
+            subItem.ShortcutKeys = Keys.Alt Or Keys.M
             subItem.Image = Me.resultsListViewImageList.Images(33)
             AddHandler subItem.Click, AddressOf buttonCopyMD5_Click
             .DropDownItems.Add(subItem)
