@@ -92,9 +92,9 @@ Namespace ___codefort
                         Return
                     End If
                     Dim obj As CSearcher.ResultInfo = Items(_objectsDeleted)
-                    Dim success As Boolean = True
-                    ' Here success means "try again". The loop repeats while the user answers Yes.
-                    While success
+                    Dim retry As Boolean = True
+                    ' The loop repeats while the user answers Yes to the retry prompt.
+                    While retry
                         Try
                             ' A Size of -1 is treated as a directory and removed with all its
                             ' contents.
@@ -108,7 +108,7 @@ Namespace ___codefort
                                 End If
                             End If
 
-                            success = False
+                            retry = False
                             DeletedItems.Add(obj)
                         Catch ee As Exception
                             If SilentMode = False Then
@@ -116,13 +116,13 @@ Namespace ___codefort
                                 ' while it is open. StopRequested is not checked until the answer.
                                 Dim dr As DialogResult = MessageBox.Show("Error:" & ee.Message & Environment.NewLine & Environment.NewLine & "Retry?", "Error deleting", MessageBoxButtons.YesNo, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                                 If dr = Windows.Forms.DialogResult.Yes Then
-                                    success = True
+                                    retry = True
                                 End If
                                 If dr = Windows.Forms.DialogResult.No Then
-                                    success = False
+                                    retry = False
                                 End If
                             Else
-                                success = False
+                                retry = False
                             End If
                         End Try
                     End While

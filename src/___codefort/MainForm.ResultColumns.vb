@@ -1,9 +1,7 @@
 Imports CSearcher
 Imports System.Runtime.InteropServices
 Imports BrightIdeasSoftware
-Imports System.Windows.Forms.DataVisualization.Charting
 Imports System.IO
-Imports System.IO.Compression
 
 Namespace ___codefort
 Partial Public NotInheritable Class MainForm
